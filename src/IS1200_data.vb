@@ -28,6 +28,15 @@ Public Class IS1200_data
         STARTUP_BACKUP = 2
     End Enum
 
+    ''' <summary>
+    ''' A schedule's type byte: TIME is the basic schedule (weekdays and a time of day), DATE the
+    ''' advanced one (weekday, day-of-month, hour and minute flags). 0 is disabled.
+    ''' </summary>
+    Public Enum scheduleType
+        TIME = 1
+        [DATE] = 2
+    End Enum
+
     'setup related events
     Public Event Update_Settings()
     Public Event Scene_CapacityChanged()

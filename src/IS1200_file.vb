@@ -20,7 +20,7 @@ Public Class IS1200_file
         Dim tDMXfreq As Integer
         Dim tDMXslots As Integer
 
-        Dim sc As scene
+        Dim sc As IS1200_data.scene
         Dim cs_load As Integer
 
 
@@ -59,8 +59,8 @@ Public Class IS1200_file
                 XMLutil.GetNodeText(ne, "DMXCTRLCH", "").Split(delim, 512)
             Dim i As Integer = 0
             For Each s In sList
-                ' Only an exact "1" sets a control-channel flag; empty fields clear it.
-                oData.dmx(i) = (s = "1")
+                ' Only an exact "1" makes the slot a control channel; other fields leave it 8-bit.
+                If s = "1" Then oData.dmxType(i) = IS1200_data.DMXSlotType.SLOT_CTRL
                 i += 1
             Next
 
@@ -77,7 +77,7 @@ Public Class IS1200_file
                 ' load.
                 If CInt(ne.GetAttribute("id")) = cs_load Then
                     'Create new scene
-                    sc = oData.CreateScene
+                    sc = oData.sceneCreate
                     sc.name = XMLutil.GetValue(ne, "name", "?")
                     s = XMLutil.GetValue(ne, "fade", "")
                     If IsNumeric(s) Then sc.fade = CDbl(s) Else sc.fade = 0
@@ -124,7 +124,7 @@ Public Class IS1200_file
             oData.SetCapacity(tDMXslots, tDMXfreq, True)
 
         Catch ex As Exception
-            oData.NewFile()
+            oData.FileNew()
         End Try
         Return True
     End Function
@@ -140,7 +140,7 @@ Public Class IS1200_file
             Dim sb As New System.Text.StringBuilder
             Dim s As String
             Dim i As Integer
-            Dim sc As scene
+            Dim sc As IS1200_data.scene
 
             doc.LoadXml("<CONFIG/>")   'Template file
 
@@ -164,7 +164,7 @@ Public Class IS1200_file
             sb.Remove(0, sb.Length)
             ' Writes all 512 flags, each followed by a comma: "1," when set and "," when clear.
             For i = 0 To &H1FF
-                If oData.dmx(i) Then
+                If oData.dmxType(i) = IS1200_data.DMXSlotType.SLOT_CTRL Then
                     sb.Append("1,")
                 Else
                     sb.Append(",")

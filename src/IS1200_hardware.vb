@@ -641,6 +641,33 @@ Public Class IS1200_hardware
 
     End Function
 
+    ''' <summary>
+    ''' Reads the clock with "CR". The reply has the CW command's layout: hundredths, seconds with
+    ''' the stop bit &amp;H80, minutes, hours, day of week, day, month, two-digit year (2000+), then
+    ''' the calibration byte in hex, where &amp;H20 set means positive (value - 32) and clear means
+    ''' negative. True on a well-formed reply.
+    ''' </summary>
+    Public Function getClock_M41T81S(ByRef time As Date, ByRef cal As Integer, ByRef stopped As Boolean) As Boolean
+        Try
+            m_comms.Open()
+            Dim s As String = m_comms.SendRecieve("CR")
+            If s.Length = 18 Then
+                Dim sS As Integer = CInt("&H" & s.Substring(2, 2))
+                Dim c As Integer = CInt("&H" & s.Substring(16, 2))
+                time = New Date(2000 + CInt(s.Substring(14, 2)), CInt(s.Substring(12, 2)), CInt(s.Substring(10, 2)), _
+                                CInt(s.Substring(6, 2)), CInt(s.Substring(4, 2)), CInt(Hex(sS And &H7F)), CInt(s.Substring(0, 2)) * 10)
+                stopped = (sS And &H80) <> 0
+                If (c And &H20) <> 0 Then cal = c - 32 Else cal = -c
+                Return True
+            End If
+        Catch ex As Exception
+        Finally
+            m_comms.Close()
+        End Try
+        Return False
+
+    End Function
+
     Public Overloads Function getADC(ByRef values() As Integer) As Boolean
         Dim result As Boolean = False
         Try

@@ -488,26 +488,26 @@ Partial Public Class frmIS1200
 
 
     Private Sub EH_Data_SceneCapacityChanged()
-        ' The grid has SCENE_ROW_ADJUST extra rows beyond the scenes and
-        ' DMX_SLOTS_START_COLUMN_ADJUST columns before slot 1.
-        Dim requiredRows As Integer = (m_data.sceneCount + SCENE_ROW_ADJUST)
-        Dim requiredCols As Integer = (m_data.dmxslots + DMX_SLOTS_START_COLUMN_ADJUST)
+        ' The grid has SceneStartRow extra rows beyond the scenes and
+        ' SlotStartCol columns before slot 1.
+        Dim requiredRows As Integer = (m_data.sceneCount + SceneStartRow)
+        Dim requiredCols As Integer = (m_data.dmxslots + SlotStartCol)
         SceneGrid.Redim(requiredRows, requiredCols)
         Dim col As Integer
         Dim slotID As Integer
         For slotID = 1 To m_data.dmxslots
-            col = (slotID + DMX_SLOTS_START_COLUMN_ADJUST) - 1
+            col = (slotID + SlotStartCol) - 1
             ' Cells are created only for columns that are new after Redim. Existing columns keep
             ' their cells, but every slot's name and type are refreshed.
-            If SceneGrid(SCENE_GRID_ROW_SEQ, col) Is Nothing Then
+            If SceneGrid(slotNumRow, col) Is Nothing Then
                 SceneGrid.Columns(col).Width = 35
 
-                SceneGrid(SCENE_GRID_ROW_SEQ, col) = New SourceGrid3.Cells.Real.Header(slotID.ToString)
-                SceneGrid(SCENE_GRID_ROW_CH, col) = New SourceGrid3.Cells.Real.Cell(vbNullString, m_edit)
-                SceneGrid(SCENE_GRID_ROW_CH, col).View = VC_CH_Name
-                SceneGrid(SCENE_GRID_ROW_NEXT, col) = New SourceGrid3.Cells.Real.Cell(vbNullString, m_edit)
+                SceneGrid(slotNumRow, col) = New SourceGrid3.Cells.Real.Header(slotID.ToString)
+                SceneGrid(nameRow, col) = New SourceGrid3.Cells.Real.Cell(vbNullString, m_edit)
+                SceneGrid(nameRow, col).View = VC_CH_Name
+                SceneGrid(typeRow, col) = New SourceGrid3.Cells.Real.Cell(vbNullString, m_edit)
             End If
-            SceneGrid(SCENE_GRID_ROW_CH, col).Value = m_data.dmxName(slotID - 1)
+            SceneGrid(nameRow, col).Value = m_data.dmxName(slotID - 1)
             DisplaySlotType(slotID - 1)
         Next
 

@@ -149,7 +149,7 @@ Partial Public Class frmIS1200
                                 End If
                             Case Else
                                 If col >= 6 Then
-                                    Dim s As scene = CType(m_data.scenes()(sceneID), scene)
+                                    Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
                                     Dim slotID As Integer = col - 6
                                     Select Case e.KeyCode
                                         Case Keys.Add
@@ -305,7 +305,7 @@ Partial Public Class frmIS1200
                     End If
                 Case Is >= 3
                     Dim sceneID As Integer = Row - 3 + 1
-                    Dim s As scene = CType(m_data.scenes()(sceneID), scene)
+                    Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
 
                     If Col >= 6 Then
                         Dim slotID As Integer = Col - 6
@@ -480,7 +480,7 @@ Partial Public Class frmIS1200
         If m_row >= 3 Then
             Dim sceneID As Integer = m_row - 3 + 1
 
-            Dim s As scene = CType(m_data.scenes()(sceneID), scene)
+            Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
 
             For iSlot As Integer = 0 To m_data.dmxslots - 1
                 ' CTRL slots are never filled or cleared; only empty slots are set to 0.
@@ -500,7 +500,7 @@ Partial Public Class frmIS1200
         If m_row >= 3 Then
             Dim sceneID As Integer = m_row - 3 + 1
 
-            Dim s As scene = CType(m_data.scenes()(sceneID), scene)
+            Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
             For iSlot As Integer = 0 To m_data.dmxslots - 1
                 If m_data(iSlot) <> DMXSlotType.SLOT_CTRL Then
                     ' Comparing an empty Nullable slot with 0 yields Nothing, which If treats as
@@ -584,7 +584,7 @@ Partial Public Class frmIS1200
                     Dim sceneID As Integer = row - 3 + 1
                     If sceneID >= 1 Then
 
-                        Dim sc As scene = CType(m_data.scenes()(sceneID), scene)
+                        Dim sc As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
                         m_IS1200.SetDMXpreviewParameters(sc, m_data.dmxslots)
 
                     End If
@@ -597,7 +597,7 @@ Partial Public Class frmIS1200
     End Sub
 
     Private Sub Scene_RefreshAll()
-        For Each o As scene In m_data.scenes
+        For Each o As IS1200_data.scene In m_data.scenes
             ' Scenes whose row lies past the grid are skipped, e.g. 13 rows fit scene IDs up to
             ' 10.
             If (o.id <= SceneGrid.RowsCount - 3) Then
@@ -606,18 +606,18 @@ Partial Public Class frmIS1200
         Next
     End Sub
     Private Sub Scene_RefreshAllInfo()
-        For Each o As scene In m_data.scenes
+        For Each o As IS1200_data.scene In m_data.scenes
             Scene_RefreshInfo(o)
         Next
     End Sub
 
-    Private Sub Scene_Refresh(ByVal oScene As scene)
+    Private Sub Scene_Refresh(ByVal oScene As IS1200_data.scene)
         Scene_RefreshInfo(oScene)
         For iSlot As Integer = 0 To m_data.dmxslots - 1
             Scene_RefreshSlot(oScene, iSlot)
         Next
     End Sub
-    Private Sub Scene_RefreshInfo(ByVal oScene As scene)
+    Private Sub Scene_RefreshInfo(ByVal oScene As IS1200_data.scene)
 
         Try
             Dim iRow As Integer = oScene.id + 3 - 1
@@ -655,7 +655,7 @@ Partial Public Class frmIS1200
 
 
     End Sub
-    Private Sub Scene_RefreshSlot(ByVal oScene As scene, ByVal slotID As Integer)
+    Private Sub Scene_RefreshSlot(ByVal oScene As IS1200_data.scene, ByVal slotID As Integer)
 
         Try
             Dim row As Integer = (3 + oScene.id) - 1
@@ -725,7 +725,7 @@ Partial Public Class frmIS1200
                 ' pushing the old one down.
                 If insert Then m_data.sceneInsert(sceneID)
 
-                Dim sc As scene = CType(m_data.scenes()(sceneID), scene)
+                Dim sc As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
 
                 ' Only the captured channels are written; slots beyond the capture length keep
                 ' their values.
