@@ -138,7 +138,7 @@ Public Class IS1200_hardware
             ' Takes either a bare port name or a Hardware entry, using only the text before the
             ' first colon. Any failure returns False without raising an event.
             Dim fields() As String = portName.Split(delim, 2)
-            m_comms.Open(fields(0), 5)
+            m_comms.Open(fields(0).Trim(), 5)
             m_comms.Close()
             result = True
 
