@@ -12,7 +12,7 @@ here=$(cd "$(dirname "$0")" && pwd)
 export IS1200_LINE=${IS1200_LINE:-/dev/ttyUSB9}
 export IS1200_INPUTS=${IS1200_INPUTS:-$(mktemp)}
 device="$here/IS1200Device/bin/Debug/net48/IS1200Device.exe"
-[ -f "$device" ] || dotnet build -v q "$here/IS1200Device/IS1200Device.vbproj" > /dev/null || exit 1
+dotnet build -v q "$here/IS1200Device/IS1200Device.vbproj" > /dev/null || exit 1
 export MONO_CONFIG=$(mktemp)
 sed 's#<dllmap dll="MonoPosixHelper" \(.*\) />#<dllmap dll="MonoPosixHelper" \1><dllentry dll="libMonoPosixHelper.so" name="set_signal" target="discard_buffer"/></dllmap>#' /etc/mono/config > "$MONO_CONFIG"
 socat pty,link="$IS1200_LINE",rawer EXEC:"mono $device $IS1200_INPUTS" &
