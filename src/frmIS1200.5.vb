@@ -320,6 +320,8 @@ Partial Public Class frmIS1200
                         Select Case Col
                             Case 1
                                 s.name = val
+                                ' As for channel names, the cell shows the name as stored.
+                                SceneGrid.Item(Row, Col).Value = s.name
                             Case 2
                                 s.SetFadeTime(val)
                             Case 3
