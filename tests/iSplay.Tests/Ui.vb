@@ -68,6 +68,9 @@ Module Ui
     ''' Starts the main window as the program does; it locates the unit on the line when shown.
     ''' </summary>
     Function OpenForm() As frmIS1200
+        ' My.Application signs the program in as the Windows user, and File > New takes the
+        ' author from that name.
+        Threading.Thread.CurrentPrincipal = New Security.Principal.WindowsPrincipal(Security.Principal.WindowsIdentity.GetCurrent())
         Dim form As New frmIS1200
         form.Show()
         Pump(Function() Part(Of ComboBox)(form, "cbPort").SelectedIndex >= 0)
