@@ -38,21 +38,32 @@ Module Ui
         Raise(grid, "OnMouseUp", e)
     End Sub
 
+    Private answers As New Queue(Of DialogResult)
+    Private WithEvents boxes As New Timer With {.Interval = 50}
+    Private boxSeen As Date
+
     ''' <summary>
-    ''' Answers the next message box with result.
+    ''' Answers the next message box with result. A box nobody expects is cancelled after a second,
+    ''' so a job that fails with a message fails its test instead of waiting.
     ''' </summary>
     Sub Answer(ByVal result As DialogResult)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Modal Then
-                                       t.Stop()
-                                       f.DialogResult = result
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        answers.Enqueue(result)
+    End Sub
+
+    Private Sub boxes_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles boxes.Tick
+        For Each f As Form In Application.OpenForms
+            If f.Modal Then
+                If answers.Count > 0 Then
+                    f.DialogResult = answers.Dequeue()
+                ElseIf boxSeen = Date.MinValue Then
+                    boxSeen = Now
+                ElseIf Now > boxSeen.AddSeconds(1) Then
+                    f.DialogResult = DialogResult.Cancel
+                End If
+                Exit Sub
+            End If
+        Next
+        boxSeen = Date.MinValue
     End Sub
 
     Function Pump(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
@@ -71,6 +82,9 @@ Module Ui
         ' My.Application signs the program in as the Windows user, and File > New takes the
         ' author from that name.
         Threading.Thread.CurrentPrincipal = New Security.Principal.WindowsPrincipal(Security.Principal.WindowsIdentity.GetCurrent())
+        answers.Clear()
+        boxes.Stop()
+        boxes.Start()
         Dim form As New frmIS1200
         form.Show()
         Pump(Function() Part(Of ComboBox)(form, "cbPort").SelectedIndex >= 0)
