@@ -206,6 +206,7 @@ Namespace SourceGrid3
         Private m_firstRow As Integer
         Private m_firstColumn As Integer
         Private m_anchor As Position = Position.Empty
+        Private m_extent As Position = Position.Empty
         Private m_dragging As Boolean
         Private m_editCell As Cells.Real.Cell
         Private m_editStartText As String
@@ -429,25 +430,39 @@ Namespace SourceGrid3
         Friend Sub LayoutChanged()
             m_firstRow = Math.Max(m_firstRow, m_fixedRows)
             m_firstColumn = Math.Max(m_firstColumn, m_fixedColumns)
-            UpdateScrollBar(m_vScroll, RowList.Count, m_fixedRows, DataHeight, 20)
-            UpdateScrollBar(m_hScroll, ColumnList.Count, m_fixedColumns, DataWidth, 50)
+            UpdateScrollBar(m_vScroll, RowList.Count, m_fixedRows, DataHeight, Function(i) RowList(i).Height)
+            UpdateScrollBar(m_hScroll, ColumnList.Count, m_fixedColumns, DataWidth, Function(i) ColumnList(i).Width)
             PlaceEditor()
             Invalidate()
         End Sub
 
-        Private Sub UpdateScrollBar(ByVal bar As ScrollBar, ByVal count As Integer, ByVal fixedCount As Integer, ByVal size As Integer, ByVal itemSize As Integer)
-            Dim scrollable As Integer = Math.Max(0, count - fixedCount)
-            Dim page As Integer = Math.Max(1, (size - fixedCount * itemSize) \ itemSize)
+        ''' <summary>
+        ''' The bar's value is the first scrolled row or column after the fixed ones; a page is as
+        ''' many of the last ones as fit, so the largest value shows the end.
+        ''' </summary>
+        Private Sub UpdateScrollBar(ByVal bar As ScrollBar, ByVal count As Integer, ByVal fixedCount As Integer, ByVal space As Integer, ByVal size As Func(Of Integer, Integer))
+            For i As Integer = 0 To Math.Min(fixedCount, count) - 1
+                space -= size(i)
+            Next
+            Dim page As Integer = 0
+            For i As Integer = count - 1 To fixedCount Step -1
+                space -= size(i)
+                If space < 0 Then Exit For
+                page += 1
+            Next
             bar.Minimum = 0
-            bar.LargeChange = page
-            bar.Maximum = Math.Max(0, scrollable - 1)
-            bar.Value = Math.Min(bar.Value, bar.Maximum)
+            bar.Maximum = Math.Max(0, count - fixedCount - 1)
+            bar.LargeChange = Math.Max(1, page)
+            bar.Value = Math.Min(bar.Value, Math.Max(0, bar.Maximum - bar.LargeChange + 1))
         End Sub
 
+        ''' <summary>
+        ''' Scrolling ends an edit in progress.
+        ''' </summary>
         Private Sub Scrolled(ByVal sender As Object, ByVal e As EventArgs)
+            EndEdit(True)
             m_firstRow = m_fixedRows + m_vScroll.Value
             m_firstColumn = m_fixedColumns + m_hScroll.Value
-            PlaceEditor()
             Invalidate()
         End Sub
 
@@ -457,14 +472,14 @@ Namespace SourceGrid3
                 Do While m_firstRow < p.Row AndAlso RowTop(p.Row) + RowList(p.Row).Height > DataHeight
                     m_firstRow += 1
                 Loop
-                m_vScroll.Value = Math.Min(m_vScroll.Maximum, m_firstRow - m_fixedRows)
+                m_vScroll.Value = m_firstRow - m_fixedRows
             End If
             If p.Column >= m_fixedColumns Then
                 If p.Column < m_firstColumn Then m_firstColumn = p.Column
                 Do While m_firstColumn < p.Column AndAlso ColumnLeft(p.Column) + ColumnList(p.Column).Width > DataWidth
                     m_firstColumn += 1
                 Loop
-                m_hScroll.Value = Math.Min(m_hScroll.Maximum, m_firstColumn - m_fixedColumns)
+                m_hScroll.Value = m_firstColumn - m_fixedColumns
             End If
         End Sub
 
@@ -680,8 +695,6 @@ Namespace SourceGrid3
             m_extent = p
             EnsureVisible(p)
         End Sub
-        Private m_extent As Position = Position.Empty
-
         Private Function ActiveCell() As Cells.Real.Cell
             Dim p As Position = m_selection.ActivePosition
             If p.IsEmpty Or p.Row >= RowList.Count Or p.Column >= ColumnList.Count Then Return Nothing
@@ -806,7 +819,7 @@ Namespace SourceGrid3
 
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
-            m_vScroll.Value = Math.Max(0, Math.Min(m_vScroll.Maximum, m_vScroll.Value - Math.Sign(e.Delta) * 3))
+            m_vScroll.Value = Math.Max(0, Math.Min(m_vScroll.Maximum - m_vScroll.LargeChange + 1, m_vScroll.Value - Math.Sign(e.Delta) * 3))
         End Sub
 
 #End Region
