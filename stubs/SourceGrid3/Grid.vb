@@ -45,24 +45,37 @@ Namespace SourceGrid3
         End Property
     End Class
 
-    Public Class RowInfoCollection
-        Private ReadOnly m_grid As Grid
+    ''' <summary>
+    ''' The grid's rows or columns, by index.
+    ''' </summary>
+    Public Class InfoCollection(Of T)
+        Private ReadOnly m_list As List(Of T)
 
-        Friend Sub New(ByVal grid As Grid)
-            m_grid = grid
+        Friend Sub New(ByVal list As List(Of T))
+            m_list = list
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As RowInfo
+        Default Public ReadOnly Property Item(ByVal index As Integer) As T
             Get
-                Return m_grid.RowList(index)
+                Return m_list(index)
             End Get
         End Property
 
         Public ReadOnly Property Count() As Integer
             Get
-                Return m_grid.RowList.Count
+                Return m_list.Count
             End Get
         End Property
+    End Class
+
+    Public Class RowInfoCollection
+        Inherits InfoCollection(Of RowInfo)
+        Private ReadOnly m_grid As Grid
+
+        Friend Sub New(ByVal grid As Grid)
+            MyBase.New(grid.RowList)
+            m_grid = grid
+        End Sub
 
         ''' <summary>
         ''' Adds an empty row at index; the rows from index on move down one.
@@ -74,26 +87,6 @@ Namespace SourceGrid3
         Public Sub Remove(ByVal index As Integer)
             m_grid.RemoveRow(index)
         End Sub
-    End Class
-
-    Public Class ColumnInfoCollection
-        Private ReadOnly m_grid As Grid
-
-        Friend Sub New(ByVal grid As Grid)
-            m_grid = grid
-        End Sub
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ColumnInfo
-            Get
-                Return m_grid.ColumnList(index)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_grid.ColumnList.Count
-            End Get
-        End Property
     End Class
 
     ''' <summary>
@@ -195,7 +188,7 @@ Namespace SourceGrid3
         Friend ReadOnly RowList As New List(Of RowInfo)
         Friend ReadOnly ColumnList As New List(Of ColumnInfo)
         Private ReadOnly m_rows As RowInfoCollection
-        Private ReadOnly m_columns As ColumnInfoCollection
+        Private ReadOnly m_columns As InfoCollection(Of ColumnInfo)
         Private ReadOnly m_selection As Selection
         Private ReadOnly m_controllers As New Controllers.GridControllers
         Private ReadOnly m_vScroll As New VScrollBar
@@ -218,7 +211,7 @@ Namespace SourceGrid3
 
         Public Sub New()
             m_rows = New RowInfoCollection(Me)
-            m_columns = New ColumnInfoCollection(Me)
+            m_columns = New InfoCollection(Of ColumnInfo)(ColumnList)
             m_selection = New Selection(Me)
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.Selectable Or ControlStyles.ResizeRedraw, True)
             m_vScroll.Dock = DockStyle.Right
@@ -265,7 +258,7 @@ Namespace SourceGrid3
             End Get
         End Property
 
-        Public ReadOnly Property Columns() As ColumnInfoCollection
+        Public ReadOnly Property Columns() As InfoCollection(Of ColumnInfo)
             Get
                 Return m_columns
             End Get
