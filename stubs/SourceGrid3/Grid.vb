@@ -354,33 +354,30 @@ Namespace SourceGrid3
         End Sub
 
         Friend Function RowTop(ByVal index As Integer) As Integer
-            Dim y As Integer = 0
-            For i As Integer = 0 To Math.Min(index, m_fixedRows) - 1
-                y += RowList(i).Height
-            Next
-            If index < m_fixedRows Then Return y
-            For i As Integer = m_firstRow To index - 1
-                y += RowList(i).Height
-            Next
-            For i As Integer = index To m_firstRow - 1
-                y -= RowList(i).Height
-            Next
-            Return y
+            Return Offset(index, m_fixedRows, m_firstRow, Function(i) RowList(i).Height)
         End Function
 
         Friend Function ColumnLeft(ByVal index As Integer) As Integer
-            Dim x As Integer = 0
-            For i As Integer = 0 To Math.Min(index, m_fixedColumns) - 1
-                x += ColumnList(i).Width
+            Return Offset(index, m_fixedColumns, m_firstColumn, Function(i) ColumnList(i).Width)
+        End Function
+
+        ''' <summary>
+        ''' Client position of a row or column: the fixed ones from 0, the others from the end of
+        ''' the fixed ones counted from the first scrolled one (negative when scrolled past).
+        ''' </summary>
+        Private Shared Function Offset(ByVal index As Integer, ByVal fixedCount As Integer, ByVal first As Integer, ByVal size As Func(Of Integer, Integer)) As Integer
+            Dim at As Integer = 0
+            For i As Integer = 0 To Math.Min(index, fixedCount) - 1
+                at += size(i)
             Next
-            If index < m_fixedColumns Then Return x
-            For i As Integer = m_firstColumn To index - 1
-                x += ColumnList(i).Width
+            If index < fixedCount Then Return at
+            For i As Integer = first To index - 1
+                at += size(i)
             Next
-            For i As Integer = index To m_firstColumn - 1
-                x -= ColumnList(i).Width
+            For i As Integer = index To first - 1
+                at -= size(i)
             Next
-            Return x
+            Return at
         End Function
 
         Private ReadOnly Property DataWidth() As Integer
@@ -460,20 +457,21 @@ Namespace SourceGrid3
         End Sub
 
         Private Sub EnsureVisible(ByVal p As Position)
-            If p.Row >= m_fixedRows Then
-                If p.Row < m_firstRow Then m_firstRow = p.Row
-                Do While m_firstRow < p.Row AndAlso RowTop(p.Row) + RowList(p.Row).Height > DataHeight
-                    m_firstRow += 1
-                Loop
-                m_vScroll.Value = m_firstRow - m_fixedRows
-            End If
-            If p.Column >= m_fixedColumns Then
-                If p.Column < m_firstColumn Then m_firstColumn = p.Column
-                Do While m_firstColumn < p.Column AndAlso ColumnLeft(p.Column) + ColumnList(p.Column).Width > DataWidth
-                    m_firstColumn += 1
-                Loop
-                m_hScroll.Value = m_firstColumn - m_fixedColumns
-            End If
+            ScrollIntoView(p.Row, m_fixedRows, m_firstRow, DataHeight, Function(i) RowList(i).Height, m_vScroll)
+            ScrollIntoView(p.Column, m_fixedColumns, m_firstColumn, DataWidth, Function(i) ColumnList(i).Width, m_hScroll)
+        End Sub
+
+        ''' <summary>
+        ''' Moves the bar so that the scrolled row or column index lies wholly in space; Scrolled
+        ''' then takes the new first one from the bar.
+        ''' </summary>
+        Private Shared Sub ScrollIntoView(ByVal index As Integer, ByVal fixedCount As Integer, ByVal first As Integer, ByVal space As Integer, ByVal size As Func(Of Integer, Integer), ByVal bar As ScrollBar)
+            If index < fixedCount Then Exit Sub
+            first = Math.Min(first, index)
+            Do While first < index AndAlso Offset(index, fixedCount, first, size) + size(index) > space
+                first += 1
+            Loop
+            bar.Value = first - fixedCount
         End Sub
 
         ''' <summary>
