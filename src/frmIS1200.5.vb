@@ -464,11 +464,11 @@ Partial Public Class frmIS1200
         If m_row >= 3 Then
             Dim sceneID As Integer = m_row - 3 + 1
 
-            ' "below" uses the parameterless insert, as Enter does after the last scene; otherwise
-            ' num scenes are inserted at the current scene's position.
+            ' "below" inserts after the current scene, or appends as Enter does after the last
+            ' scene; otherwise num scenes are inserted at the current scene's position.
             If below Then
                 For i As Integer = 1 To num
-                    m_data.sceneInsert()
+                    If sceneID = m_data.sceneCount Then m_data.sceneInsert() Else m_data.sceneInsert(sceneID + 1)
                 Next
             Else
                 For i As Integer = 1 To num
@@ -695,11 +695,10 @@ Partial Public Class frmIS1200
                 SceneGrid.Item(row, Col).Value = ("")
             End If
 
-            ' Refreshing a slot on a different row also moves m_row to that row and sends that
-            ' scene as the preview parameters; m_row is also the target row for MenuInsert,
-            ' AutoFillZeros and AutoRemoveZeros.
-            If row <> m_row Then
-                m_row = row
+            ' Refreshing a slot on the row in m_row hands that row's scene to the preview again;
+            ' m_row stays, as it is also the target row for MenuInsert, AutoFillZeros and
+            ' AutoRemoveZeros.
+            If row = m_row Then
 
                 m_IS1200.SetDMXpreviewParameters(oScene, m_data.dmxslots)
 

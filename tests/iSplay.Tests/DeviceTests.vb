@@ -161,11 +161,15 @@ Public Class DeviceTests
 
     <Fact>
     Public Sub PreviewSendsTheSelectedSceneToTheDmxBuffer()
+        data.sceneInsert()
+        SceneOf(data, 3).SetSlot(0, CByte(11))
         SceneOf(data, 2).SetSlot(0, CByte(77))
         SceneOf(data, 2).SetSlot(20, CByte(88))
         SelectScene2()
         Choose("ToolStripBtnModeDMXpreview")
         Assert.Equal(IS1200_hardware.modeType.MODE_PREVIEW_DMX, hardware.mode)
+        ' Showing percent refreshes every scene; the preview stays on the selected one.
+        Part(Of CheckBox)(form, "cbScenePercent").Checked = True
         Pump(Function() False, 2)
         Choose("ToolStripBtnModeReset")
         Dim port As New isCommPort

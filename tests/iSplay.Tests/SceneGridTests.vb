@@ -76,6 +76,12 @@ Public Class SceneGridTests
         Assert.Equal("RESET", SceneOf(data, 6).name)
         Assert.Equal("RESET", grid(8, 1).Value)
         Assert.Equal("Scene 7", grid(9, 0).Value)
+
+        Click(grid, 3, 0, MouseButtons.Right)
+        Part(Of ToolStripMenuItem)(form, "CMS_InsertBelow1").PerformClick()
+        Part(Of ContextMenuStrip)(form, "ContextMenuStrip1").Close()
+        Assert.Equal(8, data.sceneCount())
+        Assert.Equal("RESET", SceneOf(data, 7).name)
     End Sub
 
     <Fact>
