@@ -73,12 +73,12 @@ Public Class scene
             'Re-force non-zero
             If v = 0 Then v = Math.Round(1 / parent.dmxfreq, 3)
 
-            ' Example at 75.5 s: Round gives 76, m = 76 \ 60 = 1, ss = 15.5, shown as 01:15.500.
+            ' Example at 119.5 s: m = 119 \ 60 = 1, ss = 59.5, shown as 01:59.500.
             If v >= 60 Then
                 'Min:Sec format
                 Dim m As Long
                 Dim ss As Double
-                m = CLng(Math.Round(v)) \ 60
+                m = CLng(Math.Truncate(v)) \ 60
                 ss = v - (m * 60)
                 s = CStr(Format$(m, "00:")) & Format$(ss, "00.000")
             Else
@@ -120,7 +120,7 @@ Public Class scene
                     'Min:Sec format
                     Dim m As Long
                     Dim ss As Double
-                    m = CLng(Math.Round(v)) \ 60
+                    m = CLng(Math.Truncate(v)) \ 60
                     ss = v - (m * 60)
                     s = CStr(Format$(m, "00:")) & Format$(ss, "00.000")
                 Else

@@ -173,6 +173,9 @@ Public Class ShowDataTests
         Dim s As IS1200_data.scene = SceneOf(data, 2)
         s.SetFadeTime("75.5")
         Assert.Equal("01:15.500", s.FormatFadeTime())
+        Dim other As New scene(data, 3) With {.fade = 119.5, .follow = 119.5}
+        Assert.Equal("01:59.500", other.FormatFadeTime())
+        Assert.Equal("01:59.500", other.FormatFollowTime())
     End Sub
 
     <Fact>
