@@ -316,7 +316,7 @@ Public Class IS1200_hardware
                     m_mode = mode
                     RaiseEvent modeChanged(m_mode)
                     '' turn on/off timer
-                    SetMonitor(monitorEnabled)
+                    RunTimer(monitorEnabled)
                 End If
 
             End If

@@ -124,6 +124,7 @@ Public Class DeviceTests
         Assert.Equal("TX:M10", Part(Of ToolStripStatusLabel)(form, "ToolStripCommsTX").Text)
         Assert.Equal(IS1200_hardware.modeType.MODE_ONLINE, seen(0))
         Assert.Equal("iSplay Online", Status(form))
+        Assert.Equal(IS1200_hardware.modeType.MODE_ONLINE, hardware.mode)
     End Sub
 
     <Fact>
