@@ -492,10 +492,10 @@ Partial Public Class frmIS1200
     End Sub
 
     Private Sub menuDeviceProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuDeviceProgram.Click
+        Dim MonState As Boolean = cbMonitor.Checked
         Try
 
             'disable monitor
-            Dim MonState As Boolean = cbMonitor.Checked
             cbMonitor.Checked = False
             Me.EnableModeButtons(False)
 
@@ -543,13 +543,15 @@ Partial Public Class frmIS1200
 
         Catch ex As Exception
             HandleError(ex)
+            Me.EnableModeButtons(True)
+            cbMonitor.Checked = MonState
         End Try
     End Sub
 
     Private Sub menuDeviceVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuDeviceVerify.Click
+        Dim MonState As Boolean = cbMonitor.Checked
         Try
             'disable monitor
-            Dim MonState As Boolean = cbMonitor.Checked
             cbMonitor.Checked = False
             Me.EnableModeButtons(False)
 
@@ -582,18 +584,20 @@ Partial Public Class frmIS1200
             cbMonitor.Checked = MonState
         Catch ex As Exception
             HandleError(ex)
+            Me.EnableModeButtons(True)
+            cbMonitor.Checked = MonState
         End Try
 
     End Sub
 
     Private Sub menuDeviceRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuDeviceRead.Click
 
+        Dim MonState As Boolean = cbMonitor.Checked
         Try
             'save reminder upon reading
             If CheckSave() = False Then Exit Sub
 
             'disable monitor
-            Dim MonState As Boolean = cbMonitor.Checked
             cbMonitor.Checked = False
             Me.EnableModeButtons(False)
 
@@ -619,6 +623,8 @@ Partial Public Class frmIS1200
             cbMonitor.Checked = MonState
         Catch ex As Exception
             HandleError(ex)
+            Me.EnableModeButtons(True)
+            cbMonitor.Checked = MonState
         End Try
     End Sub
 

@@ -108,6 +108,23 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub AFailedReadGivesBackTheModeButtonsAndTheMonitor()
+        ' A header with a flash size of 1 byte is refused by the read.
+        Dim port As New isCommPort
+        port.Open(line, 5)
+        port.SendRecieve("FW0000" & New String("0"c, 16) & "01" & New String("0"c, 14))
+        port.Close()
+        Part(Of CheckBox)(form, "cbMonitor").Checked = True
+        Answer(DialogResult.No)
+        Answer(DialogResult.OK)
+        Answer(DialogResult.OK)
+        Choose("menuDeviceRead")
+        Assert.True(Part(Of ToolStripButton)(form, "ToolStripBtnModeReset").Enabled)
+        Assert.True(Part(Of CheckBox)(form, "cbMonitor").Checked)
+        Part(Of CheckBox)(form, "cbMonitor").Checked = False
+    End Sub
+
+    <Fact>
     Public Sub VerifyCountsAChangedByte()
         MakeShow()
         Choose("menuDeviceProgram")
