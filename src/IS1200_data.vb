@@ -375,11 +375,11 @@ Public Class IS1200_data
             dmxslots = CInt(XMLutil.GetNodeText(settings, "DMXSLOTS", "512"))
             ' The types set here are overwritten by any matching SLOT in the DMX section read
             ' below, and FileSave writes types only there. The split limit leaves everything after
-            ' the 511th comma in the last part.
+            ' the 511th comma in the last part, so its trailing commas are trimmed.
             values = XMLutil.GetNodeText(settings, "DMXCTRLCH", "").Split(New Char() {","c}, 512)
             dmxctrlID = 0
             For Each sDT In values
-                If sDT = "1" Then
+                If sDT.TrimEnd(","c) = "1" Then
                     Me.dmxType(dmxctrlID) = DMXSlotType.SLOT_CTRL
                 End If
                 dmxctrlID = dmxctrlID + 1

@@ -59,8 +59,9 @@ Public Class IS1200_file
                 XMLutil.GetNodeText(ne, "DMXCTRLCH", "").Split(delim, 512)
             Dim i As Integer = 0
             For Each s In sList
-                ' Only an exact "1" makes the slot a control channel; other fields leave it 8-bit.
-                If s = "1" Then oData.dmxType(i) = IS1200_data.DMXSlotType.SLOT_CTRL
+                ' Only "1" makes the slot a control channel; other fields leave it 8-bit. The last
+                ' field keeps the comma FileSave writes after every flag.
+                If s.TrimEnd(","c) = "1" Then oData.dmxType(i) = IS1200_data.DMXSlotType.SLOT_CTRL
                 i += 1
             Next
 
