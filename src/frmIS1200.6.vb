@@ -796,7 +796,7 @@ Partial Public Class frmIS1200
         Try
 
             ' 255 is outside -31 to 31, so text that is not a number falls through to the range
-            ' check and becomes 0.
+            ' check and becomes 0, or the calibration the device holds when it can be read.
             Dim cal As Integer = 255
 
             Try
@@ -807,7 +807,7 @@ Partial Public Class frmIS1200
 
             If (cal < -31 Or cal > 31) Then
                 cal = 0
-                m_IS1200.setclock_M41T81S(oTime, cal, running)
+                m_IS1200.getClock_M41T81S(oTime, cal, running)
             End If
 
             txtClockCal.Text = cal.ToString
