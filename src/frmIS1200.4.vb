@@ -250,8 +250,7 @@ Partial Public Class frmIS1200
         tbSetupName.Text = m_data.title
         tbSetupAuthor.Text = m_data.author
 
-        ' hh is the 12-hour clock, and no AM/PM marker is printed.
-        tbSetupDate.Text = Format$(m_data.DTstamp, "dd MMM yyyy hh:mm:ss")
+        tbSetupDate.Text = Format$(m_data.DTstamp, "dd MMM yyyy HH:mm:ss")
 
         Select Case m_data.dmxslots
             Case 32 : rbDMX32.Checked = True
