@@ -122,20 +122,20 @@ Partial Public Class frmIS1200
 
             ' The grid starts with no scene rows: 3 fixed header rows and 6 fixed columns. Row 2
             ' holds the channel names, row 1 the channel types, and row 0 the scene column titles.
-            SceneGrid.Redim(3, 6)
-            SceneGrid.FixedColumns = 6
-            SceneGrid.FixedRows = 3
+            SceneGrid.Redim(SceneStartRow, SlotStartCol)
+            SceneGrid.FixedColumns = SlotStartCol
+            SceneGrid.FixedRows = SceneStartRow
             'fill column headers
 
-            SceneGrid(2, 0) = New Cells.Real.Header("CH NAME")
-            SceneGrid(2, 0).ToolTipText = "User Defined DMX Channel(slot) Name. This is not stored in the iSplay Unit, but is saved to file."
-            SceneGrid(1, 0) = New Cells.Real.Header("CH TYPE")
-            SceneGrid(1, 0).ToolTipText = "DMX Channel(slot) Type"
-            SceneGrid(0, 1) = New Cells.Real.Header("Name")
-            SceneGrid(0, 2) = New Cells.Real.Header("Fade")
-            SceneGrid(0, 3) = New Cells.Real.Header("Follow")
-            SceneGrid(0, 4) = New Cells.Real.Header("Link")
-            SceneGrid(0, 5) = New Cells.Real.Header("Loop")
+            SceneGrid(nameRow, 0) = New Cells.Real.Header("CH NAME")
+            SceneGrid(nameRow, 0).ToolTipText = "User Defined DMX Channel(slot) Name. This is not stored in the iSplay Unit, but is saved to file."
+            SceneGrid(typeRow, 0) = New Cells.Real.Header("CH TYPE")
+            SceneGrid(typeRow, 0).ToolTipText = "DMX Channel(slot) Type"
+            SceneGrid(slotNumRow, 1) = New Cells.Real.Header("Name")
+            SceneGrid(slotNumRow, 2) = New Cells.Real.Header("Fade")
+            SceneGrid(slotNumRow, 3) = New Cells.Real.Header("Follow")
+            SceneGrid(slotNumRow, 4) = New Cells.Real.Header("Link")
+            SceneGrid(slotNumRow, 5) = New Cells.Real.Header("Loop")
             SceneGrid.Columns(0).Width = 70
             SceneGrid.Columns(1).Width = 120
             SceneGrid.Columns(2).Width = 60

@@ -41,22 +41,22 @@ Partial Public Class frmIS1200
         If currentScene = 0 Then
             ' In Backup Mode
 
-            If nextRowNumber >= 3 And nextRowNumber < SceneGrid.RowsCount Then
+            If nextRowNumber >= SceneStartRow And nextRowNumber < SceneGrid.RowsCount Then
                 SceneGrid(nextRowNumber, 1).Image = Nothing
                 SceneGrid(nextRowNumber, 1).View = VC_Name_Normal
                 SceneGrid(nextRowNumber, 5).View = VC_Loop_Normal
                 ' Maps the row back to its scene number (row 3 is scene 1) to restore the scene's
                 ' own loop count. A loop of 0 shows as an empty cell.
-                With CType(m_data.scenes(nextRowNumber - 3 + 1), IS1200_data.scene)
+                With CType(m_data.scenes(nextRowNumber - SceneStartRow + 1), IS1200_data.scene)
                     SceneGrid(nextRowNumber, 5).Value = IIf(.loop > 0, .loop.ToString, "")
                 End With
                 nextRowNumber = 0
             End If
-            If currentRowNumber >= 3 And currentRowNumber < SceneGrid.RowsCount Then
+            If currentRowNumber >= SceneStartRow And currentRowNumber < SceneGrid.RowsCount Then
                 SceneGrid(currentRowNumber, 1).Image = Nothing
                 SceneGrid(currentRowNumber, 1).View = VC_Name_Normal
                 SceneGrid(currentRowNumber, 5).View = VC_Loop_Normal
-                With CType(m_data.scenes(currentRowNumber - 3 + 1), IS1200_data.scene)
+                With CType(m_data.scenes(currentRowNumber - SceneStartRow + 1), IS1200_data.scene)
                     SceneGrid(currentRowNumber, 5).Value = IIf(.loop > 0, .loop.ToString, "")
                 End With
                 currentRowNumber = 0
@@ -68,8 +68,8 @@ Partial Public Class frmIS1200
             ' that row is left, whether its loop cell is put back to normal.
             Static storedLoopValue As Integer = 0
 
-            If currentRowNumber <> (currentScene + 3 - 1) Then
-                If currentRowNumber >= 3 And currentRowNumber < SceneGrid.RowsCount Then
+            If currentRowNumber <> (currentScene + SceneStartRow - 1) Then
+                If currentRowNumber >= SceneStartRow And currentRowNumber < SceneGrid.RowsCount Then
                     SceneGrid(currentRowNumber, 1).Image = Nothing
                     SceneGrid(currentRowNumber, 1).View = VC_Name_Normal
 
@@ -77,17 +77,17 @@ Partial Public Class frmIS1200
                     ' captured on entry was 0. Otherwise its run-state text stays.
                     If storedLoopValue = 0 Then
                         SceneGrid(currentRowNumber, 5).View = VC_Loop_Normal
-                        With CType(m_data.scenes(currentRowNumber - 3 + 1), IS1200_data.scene)
+                        With CType(m_data.scenes(currentRowNumber - SceneStartRow + 1), IS1200_data.scene)
                             SceneGrid(currentRowNumber, 5).Value = IIf(.loop > 0, .loop.ToString, "")
                         End With
                     End If
                 End If
-                currentRowNumber = currentScene + 3 - 1
+                currentRowNumber = currentScene + SceneStartRow - 1
                 ' Loop text is written only when the current scene changes. Later loopVal changes
                 ' for the same scene are not shown by this method.
                 storedLoopValue = loopVal
 
-                If currentRowNumber >= 3 And currentRowNumber < SceneGrid.RowsCount Then
+                If currentRowNumber >= SceneStartRow And currentRowNumber < SceneGrid.RowsCount Then
                     ' A loopID of 0 leaves the loop cell in its normal view.
                     If loopID > 0 Then
                         SceneGrid(currentRowNumber, 5).View = VC_Loop_Run
@@ -116,13 +116,13 @@ Partial Public Class frmIS1200
 
             ' The next-scene marker moves only when the next scene changes. The old row loses its
             ' marker before the new one gets it.
-            If nextRowNumber <> (nextScene + 3 - 1) Then
-                If nextRowNumber >= 3 And nextRowNumber < SceneGrid.RowsCount Then
+            If nextRowNumber <> (nextScene + SceneStartRow - 1) Then
+                If nextRowNumber >= SceneStartRow And nextRowNumber < SceneGrid.RowsCount Then
                     SceneGrid(nextRowNumber, 1).Image = Nothing
                     SceneGrid(nextRowNumber, 1).View = VC_Name_Normal
                 End If
-                nextRowNumber = (nextScene + 3 - 1)
-                If nextRowNumber >= 3 And nextRowNumber < SceneGrid.RowsCount Then
+                nextRowNumber = (nextScene + SceneStartRow - 1)
+                If nextRowNumber >= SceneStartRow And nextRowNumber < SceneGrid.RowsCount Then
                     SceneGrid(nextRowNumber, 1).View = VC_Name_Next
                 End If
             End If
@@ -518,7 +518,7 @@ Partial Public Class frmIS1200
 
             ' Scene id N goes to row N + 2. The empty row is inserted before Scene_Refresh fills
             ' it.
-            Dim row As Integer = (oScene.id + 3) - 1
+            Dim row As Integer = (oScene.id + SceneStartRow) - 1
             SceneGrid.Rows.Insert(row)
 
             Scene_Refresh(oScene)
@@ -529,7 +529,7 @@ Partial Public Class frmIS1200
         End Try
     End Sub
     Private Sub EH_Data_SceneDeleted(ByVal sceneNumber As Integer)
-        Dim row As Integer = (sceneNumber + 3) - 1
+        Dim row As Integer = (sceneNumber + SceneStartRow) - 1
         Try
             SceneGrid.Rows.Remove(row)
             ' Focus moves to the row that took the deleted row's place. When the last scene is
@@ -638,8 +638,8 @@ Partial Public Class frmIS1200
         Select Case True
             Case sender.Equals(CMS_Delete)
                 ' Rows below 3 are header rows, so delete does nothing there. Row 3 is scene 1.
-                If m_row >= 3 Then
-                    scene = (m_row - 3) + 1
+                If m_row >= SceneStartRow Then
+                    scene = (m_row - SceneStartRow) + 1
                     m_data.sceneDelete(scene)
                 End If
             Case sender.Equals(CMS_Insert1) : MenuInsert(1, False)

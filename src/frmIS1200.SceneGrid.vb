@@ -26,7 +26,7 @@ Partial Public Class frmIS1200
 
                 ElseIf Col = 1 Then
                     ' Row 3 is scene 1; header rows 1 and 2 give IDs of 0 or less and are ignored.
-                    Dim sceneID As Integer = Row - 3 + 1
+                    Dim sceneID As Integer = Row - SceneStartRow + 1
                     If sceneID > 0 Then
                         m_IS1200.PerformAction(actionType.GOSCENE, sceneID)
                     End If
@@ -37,7 +37,7 @@ Partial Public Class frmIS1200
             End If
 
             ' Right-clicking the channel-type row opens the type list at the mouse x position.
-            If e.Button = Windows.Forms.MouseButtons.Right AndAlso Row = 1 Then
+            If e.Button = Windows.Forms.MouseButtons.Right AndAlso Row = typeRow Then
                 ShowChannelTypeSelector(e.X)
             End If
 
@@ -58,9 +58,9 @@ Partial Public Class frmIS1200
             Dim Row As Integer = ic.Row
             Dim col As Integer = ic.Column
 
-            If Row = 1 Then
+            If Row = typeRow Then
                 ' Slot columns start at 6, so column 6 is slot 0.
-                Dim C As Integer = col - 6
+                Dim C As Integer = col - SlotStartCol
                 If first Then
                     first = False
                     slotType = CInt(m_data(C))
@@ -76,7 +76,7 @@ Partial Public Class frmIS1200
         lbChannelType.Visible = True
         ' Places the list's right edge at the given x position.
         lbChannelType.Left = xpos - lbChannelType.Width
-        lbChannelType.Top = SceneGrid.Rows.Item(1).Top + SceneGrid.Rows.Item(1).Height
+        lbChannelType.Top = SceneGrid.Rows.Item(typeRow).Top + SceneGrid.Rows.Item(typeRow).Height
         lbChannelType.BringToFront()
         lbChannelType.Focus()
     End Sub
@@ -87,8 +87,8 @@ Partial Public Class frmIS1200
             Dim Row As Integer = ic.Row
             Dim col As Integer = ic.Column
 
-            If Row = 1 Then
-                Dim C As Integer = col - 6
+            If Row = typeRow Then
+                Dim C As Integer = col - SlotStartCol
 
                 ' Index 0, the mixed entry, leaves every selected slot's type unchanged.
                 Select Case lbChannelType.SelectedIndex
@@ -132,8 +132,8 @@ Partial Public Class frmIS1200
 
                     Dim Row As Integer = ic.Row
                     Dim col As Integer = ic.Column
-                    If Row >= 3 Then
-                        Dim sceneID As Integer = Row - 3 + 1
+                    If Row >= SceneStartRow Then
+                        Dim sceneID As Integer = Row - SceneStartRow + 1
                         Select Case e.KeyCode
                             Case Keys.Insert
                                 ' Ctrl+Insert and Ctrl+Delete act only on a single selected cell
@@ -148,9 +148,9 @@ Partial Public Class frmIS1200
                                     e.Handled = True
                                 End If
                             Case Else
-                                If col >= 6 Then
+                                If col >= SlotStartCol Then
                                     Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
-                                    Dim slotID As Integer = col - 6
+                                    Dim slotID As Integer = col - SlotStartCol
                                     Select Case e.KeyCode
                                         Case Keys.Add
                                             s.IncSlot(slotID, 1)
@@ -189,12 +189,12 @@ Partial Public Class frmIS1200
                         e.Handled = True
                     Case Keys.Return
 
-                        If Row = 1 Then
-                            ShowChannelTypeSelector(SceneGrid.Columns.Item(6).Left)
+                        If Row = typeRow Then
+                            ShowChannelTypeSelector(SceneGrid.Columns.Item(SlotStartCol).Left)
 
-                        ElseIf Row = 2 Then
+                        ElseIf Row = nameRow Then
                         Else
-                            Dim sceneID As Integer = Row - 3 + 1
+                            Dim sceneID As Integer = Row - SceneStartRow + 1
                             ' Enter on the last scene appends a scene so there is a row to move
                             ' down to.
                             If sceneID = m_data.sceneCount Then
@@ -203,7 +203,7 @@ Partial Public Class frmIS1200
                             Try
                                 ' Focuses the first slot column, then the name column of the next
                                 ' row; a missing row throws and is swallowed.
-                                SceneGrid.Item(Row + 1, 6).Focus()
+                                SceneGrid.Item(Row + 1, SlotStartCol).Focus()
                                 SceneGrid.Item(Row + 1, 1).Focus()
                             Catch ex As Exception
 
@@ -214,9 +214,9 @@ Partial Public Class frmIS1200
                         ' Home alternates: from columns 2 to 6 of a scene row it goes to the name
                         ' column, otherwise to the first slot column; from the name column itself
                         ' it lands on column 6.
-                        SceneGrid.Item(Row, 6).Focus()
+                        SceneGrid.Item(Row, SlotStartCol).Focus()
 
-                        If Row >= 3 And Col <> 1 And Col <= 6 Then
+                        If Row >= SceneStartRow And Col <> 1 And Col <= SlotStartCol Then
                             SceneGrid.Item(Row, 1).Focus()
                         End If
                         e.Handled = True
@@ -228,11 +228,11 @@ Partial Public Class frmIS1200
                             SceneGrid.Item(Row, SceneGrid.ColumnsCount - 1).Focus()
 
                         ElseIf Col = SceneGrid.ColumnsCount - 1 Then
-                            If Row >= 3 Then
-                                SceneGrid.Item(Row, 6).Focus()
+                            If Row >= SceneStartRow Then
+                                SceneGrid.Item(Row, SlotStartCol).Focus()
                                 SceneGrid.Item(Row, 5).Focus()
                             End If
-                        ElseIf Col >= 6 Then
+                        ElseIf Col >= SlotStartCol Then
                             SceneGrid.Item(Row, SceneGrid.ColumnsCount - 1).Focus()
                         Else
                             SceneGrid.Item(Row, 5).Focus()
@@ -271,17 +271,17 @@ Partial Public Class frmIS1200
             Dim val As String = e.CellContext.Cell.ToString
 
             Select Case Row
-                Case 2
-                    If Col >= 6 Then
-                        Dim C As Integer = Col - 6
+                Case nameRow
+                    If Col >= SlotStartCol Then
+                        Dim C As Integer = Col - SlotStartCol
                         m_data.dmxName(C) = val
                         ' Shows the name as read back from m_data rather than the typed text.
                         SceneGrid.Item(Row, Col).Value = m_data.dmxName(C)
                     End If
 
-                Case 1
-                    If Col >= 6 Then
-                        Dim C As Integer = Col - 6
+                Case typeRow
+                    If Col >= SlotStartCol Then
+                        Dim C As Integer = Col - SlotStartCol
                         Dim output_format_changed As Boolean = False
                         val = val.Trim.ToUpper
                         ' Order matters: "CT"/"CON" are tested before "C" so "CTRL" and "CONTROL"
@@ -303,12 +303,12 @@ Partial Public Class frmIS1200
                         DisplaySlotType(C + 1)
                         DisplaySlotType(C + 2)
                     End If
-                Case Is >= 3
-                    Dim sceneID As Integer = Row - 3 + 1
+                Case Is >= SceneStartRow
+                    Dim sceneID As Integer = Row - SceneStartRow + 1
                     Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
 
-                    If Col >= 6 Then
-                        Dim slotID As Integer = Col - 6
+                    If Col >= SlotStartCol Then
+                        Dim slotID As Integer = Col - SlotStartCol
 
                         If cbScenePercent.Checked Then
                             ' In percent mode a bare number is passed with "%" appended, e.g. "50"
@@ -343,7 +343,7 @@ Partial Public Class frmIS1200
         Try
             Dim Row As Integer = SceneGrid.Selection.ActivePosition.Row
             Dim Col As Integer = SceneGrid.Selection.ActivePosition.Column
-            Dim sceneID As Integer = Row - 3 + 1
+            Dim sceneID As Integer = Row - SceneStartRow + 1
             ' Shift-modified keys are left to the grid.
             If e.Shift Then
             Else
@@ -392,7 +392,7 @@ Partial Public Class frmIS1200
         Dim enable As Boolean = True
         Dim Row As Integer = SceneGrid.Selection.ActivePosition.Row
         If Not ToolStripBtnModeReset.Enabled Then enable = False
-        If Row < 3 Then enable = False
+        If Row < SceneStartRow Then enable = False
         ToolStripBtnModeDMXpreview.Enabled = enable
         ToolStripBtnModeDMXcapture.Enabled = enable
         ToolStripBtnModeDMXcaptureInsert.Enabled = enable
@@ -461,8 +461,8 @@ Partial Public Class frmIS1200
 
     Private Sub MenuInsert(ByVal num As Integer, ByVal below As Boolean)
 
-        If m_row >= 3 Then
-            Dim sceneID As Integer = m_row - 3 + 1
+        If m_row >= SceneStartRow Then
+            Dim sceneID As Integer = m_row - SceneStartRow + 1
 
             ' "below" inserts after the current scene, or appends as Enter does after the last
             ' scene; otherwise num scenes are inserted at the current scene's position.
@@ -479,8 +479,8 @@ Partial Public Class frmIS1200
     End Sub
     Public Sub AutoFillZeros()
 
-        If m_row >= 3 Then
-            Dim sceneID As Integer = m_row - 3 + 1
+        If m_row >= SceneStartRow Then
+            Dim sceneID As Integer = m_row - SceneStartRow + 1
 
             Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
 
@@ -499,8 +499,8 @@ Partial Public Class frmIS1200
     End Sub
     Public Sub AutoRemoveZeros()
 
-        If m_row >= 3 Then
-            Dim sceneID As Integer = m_row - 3 + 1
+        If m_row >= SceneStartRow Then
+            Dim sceneID As Integer = m_row - SceneStartRow + 1
 
             Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
             For iSlot As Integer = 0 To m_data.dmxslots - 1
@@ -524,7 +524,7 @@ Partial Public Class frmIS1200
     Private Sub DisplaySlotType(ByVal slotID As Integer)
 
         If slotID >= m_data.dmxslots Then Exit Sub
-        Dim C As Integer = slotID + 6
+        Dim C As Integer = slotID + SlotStartCol
         Dim print As Boolean = False
         If slotID = 0 Then
             print = True
@@ -533,12 +533,12 @@ Partial Public Class frmIS1200
             ' partner ("(/F)" or "(/C)") whatever its own type, and the method returns early.
             Select Case m_data(slotID - 1)
                 Case DMXSlotType.SLOT_16BIT_CORSEFINE
-                    SceneGrid.Item(1, C).Value = ("(/F)")
-                    SceneGrid.Item(1, C).View = VC_CH_Type2
+                    SceneGrid.Item(typeRow, C).Value = ("(/F)")
+                    SceneGrid.Item(typeRow, C).View = VC_CH_Type2
                     Exit Sub
                 Case DMXSlotType.SLOT_16BIT_FINECORSE
-                    SceneGrid.Item(1, C).Value = ("(/C)")
-                    SceneGrid.Item(1, C).View = VC_CH_Type3
+                    SceneGrid.Item(typeRow, C).Value = ("(/C)")
+                    SceneGrid.Item(typeRow, C).View = VC_CH_Type3
                     Exit Sub
                 Case Else
                     print = True
@@ -548,21 +548,21 @@ Partial Public Class frmIS1200
         If print Then
             Select Case m_data(slotID)
                 Case DMXSlotType.SLOT_8BIT
-                    SceneGrid.Item(1, C).Value = ("")
-                    SceneGrid.Item(1, C).View = VC_CH_Type0
+                    SceneGrid.Item(typeRow, C).Value = ("")
+                    SceneGrid.Item(typeRow, C).View = VC_CH_Type0
 
                 Case DMXSlotType.SLOT_CTRL
-                    SceneGrid.Item(1, C).Value = ("CTRL")
-                    SceneGrid.Item(1, C).View = VC_CH_Type1
+                    SceneGrid.Item(typeRow, C).Value = ("CTRL")
+                    SceneGrid.Item(typeRow, C).View = VC_CH_Type1
 
                 Case DMXSlotType.SLOT_16BIT_CORSEFINE
-                    SceneGrid.Item(1, C).Value = ("CRSE")
-                    SceneGrid.Item(1, C).View = VC_CH_Type2
+                    SceneGrid.Item(typeRow, C).Value = ("CRSE")
+                    SceneGrid.Item(typeRow, C).View = VC_CH_Type2
 
 
                 Case DMXSlotType.SLOT_16BIT_FINECORSE
-                    SceneGrid.Item(1, C).Value = ("FINE")
-                    SceneGrid.Item(1, C).View = VC_CH_Type3
+                    SceneGrid.Item(typeRow, C).Value = ("FINE")
+                    SceneGrid.Item(typeRow, C).View = VC_CH_Type3
 
             End Select
         End If
@@ -579,11 +579,11 @@ Partial Public Class frmIS1200
                 m_row = row
 
                 ' Header rows have no scene to preview.
-                If row < 3 Then
+                If row < SceneStartRow Then
                     ToolStripBtnModeDMXpreview.Enabled = False
                 Else
                     ToolStripBtnModeDMXpreview.Enabled = True
-                    Dim sceneID As Integer = row - 3 + 1
+                    Dim sceneID As Integer = row - SceneStartRow + 1
                     If sceneID >= 1 Then
 
                         Dim sc As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
@@ -602,7 +602,7 @@ Partial Public Class frmIS1200
         For Each o As IS1200_data.scene In m_data.scenes
             ' Scenes whose row lies past the grid are skipped, e.g. 13 rows fit scene IDs up to
             ' 10.
-            If (o.id <= SceneGrid.RowsCount - 3) Then
+            If (o.id <= SceneGrid.RowsCount - SceneStartRow) Then
                 Scene_Refresh(o)
             End If
         Next
@@ -622,7 +622,7 @@ Partial Public Class frmIS1200
     Private Sub Scene_RefreshInfo(ByVal oScene As IS1200_data.scene)
 
         Try
-            Dim iRow As Integer = oScene.id + 3 - 1
+            Dim iRow As Integer = oScene.id + SceneStartRow - 1
             ' Cells are created on first use, so rows may be refreshed before they exist.
             If SceneGrid.Item(iRow, 0) Is Nothing Then
                 SceneGrid.Item(iRow, 0) = New Cells.Real.Header("")
@@ -660,8 +660,8 @@ Partial Public Class frmIS1200
     Private Sub Scene_RefreshSlot(ByVal oScene As IS1200_data.scene, ByVal slotID As Integer)
 
         Try
-            Dim row As Integer = (3 + oScene.id) - 1
-            Dim Col As Integer = 6 + slotID
+            Dim row As Integer = (SceneStartRow + oScene.id) - 1
+            Dim Col As Integer = SlotStartCol + slotID
             If SceneGrid.Item(row, Col) Is Nothing Then
                 SceneGrid.Item(row, Col) = New Cells.Real.Cell("", m_edit)
                 SceneGrid.Item(row, Col).View = VC_DMX_Slot
@@ -715,7 +715,7 @@ Partial Public Class frmIS1200
         Dim success As Boolean = False
         Dim intRow As Integer = SceneGrid.Selection.ActivePosition.Row
         Dim Col As Integer = SceneGrid.Selection.ActivePosition.Column
-        Dim sceneID As Integer = intRow - 3 + 1
+        Dim sceneID As Integer = intRow - SceneStartRow + 1
         If sceneID > 0 Then
             status("Capturing DMX signal")
             Dim cap As captureDMX = m_IS1200.Capture
