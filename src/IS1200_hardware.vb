@@ -243,15 +243,15 @@ Public Class IS1200_hardware
     '' this runs a timer to poll the hardware
     Private Function RunTimer(ByVal enable As Boolean) As Boolean
         Static t As New System.Timers.Timer(100)
-        Static stA As Boolean = True
+        Static bIsFirstTime As Boolean = True
 
         Try
             ' The handler is attached only on the first call. Attaching it again would run
             ' EH_timer once more per tick. The timer and flag are Static, so they persist across
             ' calls.
-            If stA Then
+            If bIsFirstTime Then
                 AddHandler t.Elapsed, AddressOf EH_timer
-                stA = False
+                bIsFirstTime = False
             End If
 
             If enable Then
@@ -462,14 +462,13 @@ Public Class IS1200_hardware
 
                 ElseIf s.Length = 36 Then
 
-                    Dim aV As Integer
-                    Dim bV As Integer
-                    Dim cV As Integer
-                    Dim dV As Integer
-                    Dim eV As Integer
-                    Dim fV As Integer
-                    Dim gV As Byte
-                    Dim hV As Byte
+                    Dim currentScene As Integer
+                    Dim loopVal As Integer
+                    Dim nextScene As Integer
+                    Dim elapsed As Integer
+                    Dim fadeTotal As Integer
+                    Dim followTotal As Integer
+                    Dim loopID As Byte
 
                     Dim _operationalMode As modeType = CType(sBuf(0), modeType)
                     If _operationalMode <> m_mode Then
@@ -479,29 +478,28 @@ Public Class IS1200_hardware
                     ' Status layout is mode at 0, loop ID at 15 and big-endian fields: current
                     ' scene 2-3, next scene 4-5, a shared elapsed count 6-8, fade total 9-11,
                     ' follow total 12-14, loop value 16-17.
-                    gV = sBuf(1)
-                    aV = getUint16(sBuf, 2)
-                    cV = getUint16(sBuf, 4)
-                    dV = getUint24(sBuf, 6)
-                    eV = getUint24(sBuf, 9)
-                    fV = getUint24(sBuf, 12)
-                    hV = sBuf(15)
-                    bV = getUint16(sBuf, 16)
+                    currentScene = getUint16(sBuf, 2)
+                    nextScene = getUint16(sBuf, 4)
+                    elapsed = getUint24(sBuf, 6)
+                    fadeTotal = getUint24(sBuf, 9)
+                    followTotal = getUint24(sBuf, 12)
+                    loopID = sBuf(15)
+                    loopVal = getUint16(sBuf, 16)
 
                     ' Both percentages divide the same count and are capped at 100. Elapsed 150
                     ' over a fade total of 300 gives 50. A zero total gives 100, and followUsed is
                     ' False when the follow total is zero.
                     Dim fadePercent As Integer = 100
-                    If eV > 0 Then
-                        fadePercent = (dV * 100) \ eV
+                    If fadeTotal > 0 Then
+                        fadePercent = (elapsed * 100) \ fadeTotal
                         If fadePercent > 100 Then fadePercent = 100
                     End If
                     Dim followPercent As Integer = 100
-                    If fV > 0 Then
-                        followPercent = (dV * 100) \ fV
+                    If followTotal > 0 Then
+                        followPercent = (elapsed * 100) \ followTotal
                         If followPercent > 100 Then followPercent = 100
                     End If
-                    RaiseEvent UpdateMonitor(_operationalMode, aV, cV, fadePercent, followPercent, fV > 0, hV, bV)
+                    RaiseEvent UpdateMonitor(_operationalMode, currentScene, nextScene, fadePercent, followPercent, followTotal > 0, loopID, loopVal)
                 End If
 
             End If
@@ -518,7 +516,7 @@ Public Class IS1200_hardware
         getUint16 = data(position)
         getUint16 *= 256
         position += 1
-        getUint16 += CInt(data(position))
+        getUint16 += data(position)
     End Function
 
     ''' <summary>
@@ -529,10 +527,10 @@ Public Class IS1200_hardware
         getUint24 = data(position)
         getUint24 *= 256
         position += 1
-        getUint24 += CInt(data(position))
+        getUint24 += data(position)
         getUint24 *= 256
         position += 1
-        getUint24 += CInt(data(position))
+        getUint24 += data(position)
     End Function
 
 #End Region
@@ -559,9 +557,9 @@ Public Class IS1200_hardware
                     stABuf.Append("GO")
                     ' The scene number goes low byte first: scene 300 sends "GO2C01". Bits above
                     ' 16 are dropped.
-                    stABuf.Append(Hex(sceneNum And CLng(&HFF)).PadLeft(2, "0"c))
+                    stABuf.Append(Hex(sceneNum And &HFF).PadLeft(2, "0"c))
                     sceneNum >>= 8
-                    stABuf.Append(Hex(sceneNum And CLng(&HFF)).PadLeft(2, "0"c))
+                    stABuf.Append(Hex(sceneNum And &HFF).PadLeft(2, "0"c))
                 Case actionType.GONEXT
                     stABuf.Append("G+")
                 Case actionType.GOBACK
@@ -1027,7 +1025,7 @@ Public Class IS1200_hardware
             Next
 
         Else
-            Throw New Exception("Error Reading Block" & sOUT & ":0x" & Hex(startAdd.ToString).PadLeft(4, "0"c))
+            Throw New Exception("Error Reading Block" & sOUT & ":0x" & Hex(startAdd).PadLeft(4, "0"c))
         End If
     End Sub
 
@@ -1066,7 +1064,7 @@ Public Class IS1200_hardware
 
         '' here load the result
         If sTR <> ">OK" Then
-            Throw New Exception("Error Writing Block" & sOUT & ":0x" & Hex(startAdd.ToString).PadLeft(4, "0"c))
+            Throw New Exception("Error Writing Block" & sOUT & ":0x" & Hex(startAdd).PadLeft(4, "0"c))
         End If
 
     End Sub
@@ -1076,7 +1074,7 @@ Public Class IS1200_hardware
         Do While numbytes > 0
             ' Low byte first: 0x1234 with two bytes gives "3412". With one byte it gives "34", and
             ' higher bits are dropped.
-            stB.Append(Hex(address And CInt(&HFF)).PadLeft(2, "0"c))
+            stB.Append(Hex(address And &HFF).PadLeft(2, "0"c))
             address >>= 8
             numbytes -= 1
         Loop
