@@ -108,11 +108,11 @@ Public Class IS1200_memorymap
         'Work Values
         Dim mmp As Integer
         Dim tbyte As Byte
-        Dim chanID As Integer
+        Dim dataOffset As Integer
         Dim mask As Byte
         Dim mask0 As Byte
         Dim mask1 As Byte
-        Dim msk As Integer
+        Dim frames As Integer
 
         'Scenes
         Dim iScene As IS1200_data.scene
@@ -132,10 +132,10 @@ Public Class IS1200_memorymap
         Dim dmxslots As Integer = GetData16bit(&H42UI)
         ' The byte at 0x44 holds 3000 / dmxfreq as Assemble wrote it, so this gets the rate back,
         ' e.g. 30 -> 100 -> 30 or 44 -> 68 -> 44. A stored 0 throws on the conversion to Integer.
-        Dim dmxIntervalUS As Integer = 3000 / GetData8bit(&H44UI)
+        Dim dmxfreq As Integer = 3000 / GetData8bit(&H44UI)
 
 
-        'Startupization
+        'Startup
         tbyte = GetData8bit(&H46UI)
         ' Unknown values read as ONLINE, while Assemble writes an unknown mode as OFFLINE.
         Select Case tbyte
@@ -169,8 +169,8 @@ Public Class IS1200_memorymap
             mask0 = (mask0 >> 1)
             mask1 = (mask1 >> 1)
             If (n Mod 8) = 0 Then
-                mask0 = (GetData8bit(CInt(&HA0UI) + CInt(n \ 8)))
-                mask1 = (GetData8bit(CInt(&HE0UI) + CInt(n \ 8)))
+                mask0 = (GetData8bit(&HA0 + n \ 8))
+                mask1 = (GetData8bit(&HE0 + n \ 8))
             End If
 
             ' A slot type is two bits, one from each 64-byte mask (0xA0 and 0xE0), lowest slot in
@@ -207,8 +207,8 @@ Public Class IS1200_memorymap
             ' 254 marks a fade override; Assemble writes 255 otherwise. Dividing by the rate
             ' undoes the multiply in Assemble, e.g. 60 at rate 30 gives 2.
             If tbyte = 254 Then
-                msk = GetData24bit(mmp + 20)
-                tti.fadeOverride = msk / dmxIntervalUS
+                frames = GetData24bit(mmp + 20)
+                tti.fadeOverride = frames / dmxfreq
             Else
                 tti.fadeOverride = Nothing
             End If
@@ -234,8 +234,8 @@ Public Class IS1200_memorymap
             tsc.sceneID = GetData16bit(mmp + 17)
             tbyte = GetData8bit(mmp + 19)
             If tbyte = 254 Then
-                msk = GetData24bit(mmp + 20)
-                tsc.fadeOverride = msk / dmxIntervalUS
+                frames = GetData24bit(mmp + 20)
+                tsc.fadeOverride = frames / dmxfreq
             Else
                 tsc.fadeOverride = Nothing
             End If
@@ -275,20 +275,20 @@ Public Class IS1200_memorymap
 
             iScene = oData.sceneCreate
 
-            'SceneID
-            chanID = GetData16bit(mmp)
+            'Slot data offset
+            dataOffset = GetData16bit(mmp)
 
-            'FadeMe
-            iScene.fade = GetData24bit(mmp + &H2UI) / dmxIntervalUS
+            'Fade
+            iScene.fade = GetData24bit(mmp + &H2UI) / dmxfreq
 
             'Follow
-            msk = GetData24bit(mmp + &H5UI)
+            frames = GetData24bit(mmp + &H5UI)
             ' 0 means no follow. Assemble writes a zero-length follow as 1, so 1 reads back as 0.
-            If msk = 0 Then
+            If frames = 0 Then
                 iScene.follow = Nothing
             Else
-                If msk = 1 Then msk = 0
-                iScene.follow = msk / dmxIntervalUS
+                If frames = 1 Then frames = 0
+                iScene.follow = frames / dmxfreq
             End If
 
             'Scene Link
@@ -298,10 +298,10 @@ Public Class IS1200_memorymap
             iScene.loop = GetData16bit(mmp + &HAUI)
 
             'ChangeBaseOffsetForMemory
-            chanID = chanID + (10 * 1024)
+            dataOffset = dataOffset + (10 * 1024)
 
             'Store Name
-            iScene.name = GetDataStr(chanID - 16, 16)
+            iScene.name = GetDataStr(dataOffset - 16, 16)
 
             'fMem Bitstring
             n = 0
@@ -310,20 +310,20 @@ Public Class IS1200_memorymap
             ' only slot 2 of the group.
             mask = 0
             Do
-                ' Same shift-then-reload order as the slot-type loop. chanID moves past the mask
+                ' Same shift-then-reload order as the slot-type loop. dataOffset moves past the mask
                 ' and past each value byte. The body runs once even when dmxslots is 0.
                 mask = (mask >> 1)
                 If n Mod 8 = 0 Then
-                    mask = (GetData8bit(chanID))
-                    chanID = chanID + 1
+                    mask = (GetData8bit(dataOffset))
+                    dataOffset = dataOffset + 1
                 End If
                 If (mask And 1UI) Then
                     'This slot is disabled for this scene
                     iScene.slot(n) = Nothing
                 Else
                     'This slot is enabled for this scene
-                    iScene.slot(n) = GetData8bit(chanID)
-                    chanID = chanID + 1
+                    iScene.slot(n) = GetData8bit(dataOffset)
+                    dataOffset = dataOffset + 1
                 End If
                 n = n + 1
             Loop While n < dmxslots
@@ -331,7 +331,7 @@ Public Class IS1200_memorymap
             mmp += 16
         Next
 
-        oData.SetCapacity(dmxslots, dmxIntervalUS, True)
+        oData.SetCapacity(dmxslots, dmxfreq, True)
 
     End Sub
 
@@ -345,7 +345,7 @@ Public Class IS1200_memorymap
         Try
 
             For n As Integer = 0 To len - 1
-                If c_MemoryMap(CInt(offset + n)) = &H0UI Then
+                If c_MemoryMap(offset + n) = &H0UI Then
                     len = n
                     Exit For
                 End If
@@ -382,7 +382,7 @@ Public Class IS1200_memorymap
         Dim n2 As Integer
         For n2 = 1 To 3
             mem = mem << 8
-            mem += c_MemoryMap(CInt(offset + 3 - n2))
+            mem += c_MemoryMap(offset + 3 - n2)
         Next
         Return mem
     End Function
@@ -403,13 +403,13 @@ Public Class IS1200_memorymap
     Public Sub Assemble(ByVal oData As IS1200_data, ByVal firmwareRev As Integer, ByRef sWarning As String)
 
         'Work Values
-        Dim memmeecup As Integer
+        Dim eepromOffset As Integer
         Dim mask0 As Byte
         Dim mask1 As Byte
         Dim offset As Integer = 0
-        ' memmeecup is the write position inside the EEPROM area (index 0x2800 + memmeecup). It
-        ' must stay below 65536, both for the array and because it is stored as a 16-bit pointer.
-        memmeecup = 0
+        ' eepromOffset is the write position inside the EEPROM area (index 0x2800 + eepromOffset).
+        ' It must stay below 65536, both for the array and because it is stored as a 16-bit pointer.
+        eepromOffset = 0
         Dim n As Integer
         Dim SlotMaskOffset As Integer
 
@@ -428,8 +428,8 @@ Public Class IS1200_memorymap
         'Schedules
         Dim tsch As IS1200_data.schedule
 
-        Dim bits As UInteger
-        Dim nbits As UInteger
+        Dim followFrames As UInteger
+        Dim fadeFrames As UInteger
 
 
         'default new memory
@@ -504,8 +504,8 @@ Public Class IS1200_memorymap
                 mask = (mask << 1)
             Next
 
-            c_MemoryMap(CInt(&HA0UI) + SlotMaskOffset) = mask0
-            c_MemoryMap(CInt(&HE0UI) + SlotMaskOffset) = mask1
+            c_MemoryMap(&HA0 + SlotMaskOffset) = mask0
+            c_MemoryMap(&HE0 + SlotMaskOffset) = mask1
         Next
 
         'Input Triggers
@@ -516,14 +516,14 @@ Public Class IS1200_memorymap
             SetDataStr(tti.name, offset, 16)
             SetData8bit(tti.action, offset + 16)
             SetData16bit(tti.sceneID, offset + 17)
-            nbits = 0
+            fadeFrames = 0
             If tti.fadeOverride.HasValue Then
                 ' Stored as value * dmxfreq rounded, e.g. 2.5 at 30 gives 75. A result of 0 is
                 ' raised to 1.
-                nbits = tti.fadeOverride.Value * oData.dmxfreq
-                If nbits = 0 Then nbits = 1
+                fadeFrames = tti.fadeOverride.Value * oData.dmxfreq
+                If fadeFrames = 0 Then fadeFrames = 1
                 SetData8bit(254, offset + 19)
-                SetData24bit(nbits, offset + 20)
+                SetData24bit(fadeFrames, offset + 20)
                 If firmwareRev = 200 Then
                     sWarning &= "Input Trigger " & (n + 1).ToString & ": Fade Override not supported in Firmware V2.00, it will have no effect." & vbNewLine
                 End If
@@ -548,12 +548,12 @@ Public Class IS1200_memorymap
             SetDataStr(tsch.name, offset, 16)
             SetData8bit(tsch.action, offset + 16)
             SetData16bit(tsch.sceneID, offset + 17)
-            nbits = 0
+            fadeFrames = 0
             If tsch.fadeOverride.HasValue Then
-                nbits = tsch.fadeOverride.Value * oData.dmxfreq
-                If nbits = 0 Then nbits = 1
+                fadeFrames = tsch.fadeOverride.Value * oData.dmxfreq
+                If fadeFrames = 0 Then fadeFrames = 1
                 SetData8bit(254, offset + 19)
-                SetData24bit(nbits, offset + 20)
+                SetData24bit(fadeFrames, offset + 20)
                 If firmwareRev = 200 Then
                     sWarning &= "Schedule " & (n + 1).ToString & ": Fade Override not supported in Firmware V2.00, it will have no effect." & vbNewLine
                 End If
@@ -591,30 +591,30 @@ Public Class IS1200_memorymap
         offset = &H800UI
         ' The EEPROM area starts with a 16-byte header: timestamp ticks at +0, table end at +8 and
         ' data end at +10, both written at the end.
-        SetData64bit(oData.DTstamp.Ticks(), 10240 + memmeecup)
-        memmeecup += 16
+        SetData64bit(oData.DTstamp.Ticks(), 10240 + eepromOffset)
+        eepromOffset += 16
         For Each tsc In oData.scenes
             ' The name is written first. The table stores the position just after it, and
             ' Disassemble reads the name 16 bytes before that position.
-            SetDataStr(tsc.name, &H2800UI + memmeecup, 16)
-            memmeecup += 16
+            SetDataStr(tsc.name, &H2800UI + eepromOffset, 16)
+            eepromOffset += 16
 
-            nbits = 0
+            fadeFrames = 0
             If tsc.fade > 0 Then
-                nbits = tsc.fade * oData.dmxfreq
-                If nbits = 0 Then nbits = 1
+                fadeFrames = tsc.fade * oData.dmxfreq
+                If fadeFrames = 0 Then fadeFrames = 1
             End If
 
-            bits = 0
+            followFrames = 0
             If tsc.follow.HasValue Then
-                bits = tsc.follow.Value * oData.dmxfreq
-                If bits = 0 Then bits = 1
+                followFrames = tsc.follow.Value * oData.dmxfreq
+                If followFrames = 0 Then followFrames = 1
             End If
 
-            ' 16-bit pointer, so memmeecup beyond 65535 does not fit.
-            SetData16bit(memmeecup, offset)
-            SetData24bit(nbits, offset + 2)
-            SetData24bit(bits, offset + 5)
+            ' 16-bit pointer, so eepromOffset beyond 65535 does not fit.
+            SetData16bit(eepromOffset, offset)
+            SetData24bit(fadeFrames, offset + 2)
+            SetData24bit(followFrames, offset + 5)
             SetData16bit(tsc.link, offset + 8)
             SetData16bit(tsc.loop, offset + 10)
             SetData8bit(0, offset + 12)
@@ -639,13 +639,13 @@ Public Class IS1200_memorymap
                 ' A group's mask and values are written only once its eighth slot has been
                 ' counted. Values follow in slot order, for enabled slots only.
                 If maskCnt = 0 Then
-                    SetData8bit(maskSlot, &H2800UI + memmeecup)
-                    memmeecup += 1
+                    SetData8bit(maskSlot, &H2800UI + eepromOffset)
+                    eepromOffset += 1
                     For b = 1 To 8
                         bv = n - 8 + b
                         If tsc.slot(bv) IsNot Nothing Then
-                            c_MemoryMap(CInt(&H2800UI + memmeecup)) = tsc.slot(bv).Value
-                            memmeecup += 1
+                            c_MemoryMap(&H2800 + eepromOffset) = tsc.slot(bv).Value
+                            eepromOffset += 1
                         End If
                     Next
                 End If
@@ -660,18 +660,18 @@ Public Class IS1200_memorymap
             offset += 16 - b
         End If
 
-        'MemoryMemoryPlace Alignment
-        b = memmeecup Mod 16
+        'EEPROM offset alignment
+        b = eepromOffset Mod 16
         ' Rounds the data end up to a multiple of 16, e.g. 0x1234 -> 0x1240.
         If b > 0 Then
-            memmeecup += 16 - b
+            eepromOffset += 16 - b
         End If
 
         ' Table end and data end are written both to flash (0x08, 0x0A) and to the EEPROM header.
         SetData16bit(offset, &H8UI)
-        SetData16bit(memmeecup, &HAUI)
+        SetData16bit(eepromOffset, &HAUI)
         SetData16bit(offset, 10240 + &H8UI)
-        SetData16bit(memmeecup, 10240 + &HAUI)
+        SetData16bit(eepromOffset, 10240 + &HAUI)
     End Sub
 
     ''' <summary>
