@@ -139,11 +139,11 @@ Public Class IS1200_memorymap
         tbyte = GetData8bit(&H46UI)
         ' Unknown values read as ONLINE, while Assemble writes an unknown mode as OFFLINE.
         Select Case tbyte
-            Case &H0UI
+            Case IS1200_hardware.modeType.MODE_OFFLINE
                 oData.startupMode = IS1200_data.StartUpModeType.STARTUP_OFFLINE
-            Case &H10UI
+            Case IS1200_hardware.modeType.MODE_ONLINE
                 oData.startupMode = IS1200_data.StartUpModeType.STARTUP_ONLINE
-            Case &H40UI
+            Case IS1200_hardware.modeType.MODE_BACKUP
                 oData.startupMode = IS1200_data.StartUpModeType.STARTUP_BACKUP
             Case Else
                 oData.startupMode = IS1200_data.StartUpModeType.STARTUP_ONLINE
@@ -450,14 +450,14 @@ Public Class IS1200_memorymap
         SetData8bit(3000 / oData.dmxfreq, &H44)
         Select Case oData.startupMode
             Case IS1200_data.StartUpModeType.STARTUP_OFFLINE
-                SetData8bit(&H0, &H46)
+                SetData8bit(IS1200_hardware.modeType.MODE_OFFLINE, &H46)
             Case IS1200_data.StartUpModeType.STARTUP_ONLINE
-                SetData8bit(&H10, &H46)
+                SetData8bit(IS1200_hardware.modeType.MODE_ONLINE, &H46)
             Case IS1200_data.StartUpModeType.STARTUP_BACKUP
-                SetData8bit(&H40, &H46)
+                SetData8bit(IS1200_hardware.modeType.MODE_BACKUP, &H46)
             ' Unknown modes are written as OFFLINE.
             Case Else
-                SetData8bit(&H0, &H46)
+                SetData8bit(IS1200_hardware.modeType.MODE_OFFLINE, &H46)
         End Select
         SetData16bit(oData.onlineTriggerScene, &H47)
         SetData8bit(oData.backupTriggerDelaySeconds, &H49)
