@@ -149,7 +149,7 @@ Partial Public Class frmIS1200
                                 End If
                             Case Else
                                 If col >= SlotStartCol Then
-                                    Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
+                                    Dim s As IS1200_data.scene = m_data.scenes()(sceneID)
                                     Dim slotID As Integer = col - SlotStartCol
                                     Select Case e.KeyCode
                                         Case Keys.Add
@@ -305,7 +305,7 @@ Partial Public Class frmIS1200
                     End If
                 Case Is >= SceneStartRow
                     Dim sceneID As Integer = Row - SceneStartRow + 1
-                    Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
+                    Dim s As IS1200_data.scene = m_data.scenes()(sceneID)
 
                     If Col >= SlotStartCol Then
                         Dim slotID As Integer = Col - SlotStartCol
@@ -482,7 +482,7 @@ Partial Public Class frmIS1200
         If m_row >= SceneStartRow Then
             Dim sceneID As Integer = m_row - SceneStartRow + 1
 
-            Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
+            Dim s As IS1200_data.scene = m_data.scenes()(sceneID)
 
             For iSlot As Integer = 0 To m_data.dmxslots - 1
                 ' CTRL slots are never filled or cleared; only empty slots are set to 0.
@@ -502,7 +502,7 @@ Partial Public Class frmIS1200
         If m_row >= SceneStartRow Then
             Dim sceneID As Integer = m_row - SceneStartRow + 1
 
-            Dim s As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
+            Dim s As IS1200_data.scene = m_data.scenes()(sceneID)
             For iSlot As Integer = 0 To m_data.dmxslots - 1
                 If m_data(iSlot) <> DMXSlotType.SLOT_CTRL Then
                     ' Comparing an empty Nullable slot with 0 yields Nothing, which If treats as
@@ -586,7 +586,7 @@ Partial Public Class frmIS1200
                     Dim sceneID As Integer = row - SceneStartRow + 1
                     If sceneID >= 1 Then
 
-                        Dim sc As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
+                        Dim sc As IS1200_data.scene = m_data.scenes()(sceneID)
                         m_IS1200.SetDMXpreviewParameters(sc, m_data.dmxslots)
 
                     End If
@@ -670,7 +670,7 @@ Partial Public Class frmIS1200
 
             If oScene.slot(slotID).HasValue Then
 
-                Dim i As Integer = CInt(oScene.slot(slotID).Value)
+                Dim i As Integer = oScene.slot(slotID).Value
                 Dim strValue As String
                 If cbScenePercent.Checked Then
                     ' In percent mode 0 and 255 show as "Z" and "F"; other values scale by integer
@@ -726,7 +726,7 @@ Partial Public Class frmIS1200
                 ' pushing the old one down.
                 If insert Then m_data.sceneInsert(sceneID)
 
-                Dim sc As IS1200_data.scene = CType(m_data.scenes()(sceneID), IS1200_data.scene)
+                Dim sc As IS1200_data.scene = m_data.scenes()(sceneID)
 
                 ' Only the captured channels are written; slots beyond the capture length keep
                 ' their values.

@@ -196,7 +196,7 @@ Partial Public Class frmIS1200
             Dim ctrl As Control
             Dim it As IS1200_data.inputTrigger
 
-            ctrl = CType(sender, Control)
+            ctrl = sender
 
             'name = item ID
             sArr = ctrl.Name.Split("_")

@@ -80,10 +80,10 @@ Public Class scene
                 Dim ss As Double
                 m = CLng(Math.Truncate(v)) \ 60
                 ss = v - (m * 60)
-                s = CStr(Format$(m, "00:")) & Format$(ss, "00.000")
+                s = Format$(m, "00:") & Format$(ss, "00.000")
             Else
                 'Seconds - Milliseconds
-                s = CStr(Format$(v, "0.000"))
+                s = Format$(v, "0.000")
             End If
 
         End If
@@ -122,10 +122,10 @@ Public Class scene
                     Dim ss As Double
                     m = CLng(Math.Truncate(v)) \ 60
                     ss = v - (m * 60)
-                    s = CStr(Format$(m, "00:")) & Format$(ss, "00.000")
+                    s = Format$(m, "00:") & Format$(ss, "00.000")
                 Else
                     'Seconds - Milliseconds
-                    s = CStr(Format$(v, "0.000"))
+                    s = Format$(v, "0.000")
                 End If
             End If
         End If
