@@ -171,7 +171,7 @@ Public Class IS1200_data
     Public backupTriggerGoOnline As Boolean
 
     Private c_changed As Boolean = False
-    Private c_i_sdirty As Boolean
+    Private c_isDirty As Boolean
 
     Public Sub New()
         Clear()
@@ -255,7 +255,7 @@ Public Class IS1200_data
             value = Me.sceneCount()
             If value > 0 Then
                 For ss = 1 To value
-                    s = CType(Me.scenes()(ss), scene)
+                    s = Me.scenes()(ss)
                     ' A link past the last counted scene, or to the scene itself, is flagged.
                     ' loopWarning is raised only for such scenes that also loop. Flags are only
                     ' set here, never cleared.
@@ -779,7 +779,7 @@ Public Class IS1200_data
     ''' </summary>
     Public Sub sceneDelete(ByVal index As Integer)
         Dim delconfirm As Boolean
-        Dim limit As Integer
+        Dim newindex As Integer
         Dim ss As Integer
         Dim ss_link As Boolean
         Dim s As scene
@@ -803,7 +803,7 @@ Public Class IS1200_data
         ' Uses sceneCount, so links from scenes beyond the capacity are not listed here, though
         ' they are still adjusted below.
         For ss = 1 To Me.sceneCount()
-            s = CType(c_scenes(ss), scene)
+            s = c_scenes(ss)
             If s.link = index Then
                 ' current scene links to  scene being deleted
                 If Not ss_link Then
@@ -817,7 +817,7 @@ Public Class IS1200_data
             End If
         Next
         For ss = 1 To Me.inputTriggerCount()
-            ctrg = CType(c_InputTriggers(ss), inputTrigger)
+            ctrg = c_InputTriggers(ss)
             If ctrg.sceneID = index Then
                 ' current input trigger triggers scene
                 If Not bIPTriggerLink Then
@@ -831,7 +831,7 @@ Public Class IS1200_data
             End If
         Next
         For ss = 1 To scheduleCount()
-            sch = CType(c_schedules(ss), schedule)
+            sch = c_schedules(ss)
             If sch.sceneID = index Then
                 ' current schedule triggers scene being deleted
                 If Not bSchedLink Then
@@ -847,7 +847,7 @@ Public Class IS1200_data
         ' Confirmation is only asked when something refers to the scene. If no handler sets
         ' Confirm, delconfirm stays False and nothing is deleted.
         If sMSG.Length > 0 Then
-            s = CType(c_scenes(index), scene)
+            s = c_scenes(index)
             sMSG = "Delete Warning for Scene " & s.id.ToString() & " (" & s.name & ") !!" & vbCrLf & sMSG & vbCrLf & "Are you sure you wish to continue?"
             RaiseEvent ConfirmYesNo(sMSG, delconfirm)
         Else
@@ -860,12 +860,12 @@ Public Class IS1200_data
             ' (disabled) for backup. Higher references shift down by one.
             If Me.onlineTriggerScene > index Then Me.onlineTriggerScene -= 1 Else If Me.onlineTriggerScene = index Then Me.onlineTriggerScene = 1
             If Me.backupTriggerScene > index Then Me.backupTriggerScene -= 1 Else If Me.backupTriggerScene = index Then Me.backupTriggerScene = 0
-            limit = 1
+            newindex = 1
             For Each s In c_scenes
                 ' Every linkWarning is cleared, then set again only for links that pointed at the
                 ' deleted scene, which become 0. loopWarning is left as it was.
                 s.linkWarning = False
-                s.id = limit
+                s.id = newindex
                 If s.link > index Then
                     s.link -= 1
                 ElseIf s.link = index Then
@@ -873,9 +873,9 @@ Public Class IS1200_data
                     s.linkWarning = True
                 End If
                 RaiseEvent Scene_Info_Changed(s)
-                limit = limit + 1
+                newindex = newindex + 1
             Next
-            limit = 1
+            newindex = 1
             For Each ctrg In c_InputTriggers
                 If ctrg.sceneID > index Then
                     ctrg.sceneID -= 1
@@ -885,9 +885,9 @@ Public Class IS1200_data
                     ctrg.action = 0
                     ctrg.sceneID = 0
                 End If
-                limit += 1
+                newindex += 1
             Next
-            limit = 1
+            newindex = 1
             For Each sch In c_schedules
                 If sch.sceneID > index Then
                     sch.sceneID -= 1
@@ -895,7 +895,7 @@ Public Class IS1200_data
                     sch.action = 0
                     sch.sceneID = 0
                 End If
-                limit += 1
+                newindex += 1
             Next
         End If
 
@@ -928,7 +928,7 @@ Public Class IS1200_data
     ''' index is zero-based, so scheduleItem(0) is schedule 1.
     ''' </summary>
     Public Function scheduleItem(ByVal index As Integer) As schedule
-        Return CType(c_schedules.Item(index + 1), schedule)
+        Return c_schedules.Item(index + 1)
     End Function
 
     Private Sub InputTriggerInit()
@@ -945,7 +945,7 @@ Public Class IS1200_data
     ''' index is zero-based, so inputTriggerItem(0) is trigger 1.
     ''' </summary>
     Public Function inputTriggerItem(ByVal index As Integer) As inputTrigger
-        Return CType(c_InputTriggers.Item(index + 1), inputTrigger)
+        Return c_InputTriggers.Item(index + 1)
     End Function
 
     '========================================================================================
