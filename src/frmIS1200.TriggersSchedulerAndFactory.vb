@@ -667,7 +667,7 @@ Partial Public Class frmIS1200
     ''' ItemCheck fires before the check state changes, so the new state is read from NewValue, not
     ''' the control.
     ''' </summary>
-    Private Sub Schedule_CLB_SelectedValueChanged( _
+    Private Sub Schedule_CLB_ItemCheck( _
         ByVal sender As Object, _
         ByVal e As System.EventArgs _
     ) Handles clbScheduleWeekdays.ItemCheck, _
