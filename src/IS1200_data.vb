@@ -343,7 +343,6 @@ Public Class IS1200_data
         Dim schedule As schedule
         Dim ctrg As inputTrigger
         Dim sceneID As Integer
-        Dim scheduleID As Integer
         Dim pdl As Integer
         Dim values() As String
         Dim slotID As Integer

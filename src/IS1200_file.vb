@@ -139,7 +139,6 @@ Public Class IS1200_file
 
             Dim doc As New XmlDocument
             Dim sb As New System.Text.StringBuilder
-            Dim s As String
             Dim i As Integer
             Dim sc As IS1200_data.scene
 

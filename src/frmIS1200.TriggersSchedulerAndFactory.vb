@@ -31,7 +31,6 @@ Partial Public Class frmIS1200
 
         'row title
         Dim sb As New StringBuilder
-        Dim objTimeSpan As TimeSpan
 
         Dim cnt As Integer
         Dim col As Integer
