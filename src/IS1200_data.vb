@@ -343,7 +343,7 @@ Public Class IS1200_data
         Dim schedule As schedule
         Dim ctrg As inputTrigger
         Dim sceneID As Integer
-        Dim pdl As Integer
+        Dim level As Integer
         Dim values() As String
         Dim slotID As Integer
         Dim dmxctrlID As Integer
@@ -502,10 +502,10 @@ Public Class IS1200_data
                         ' non-numeric field leaves the slot unset. Fields beyond the slot array
                         ' are ignored.
                         If IsNumeric(sDT) Then
-                            pdl = CInt(sDT)
-                            If pdl > 255 Then pdl = 255
-                            If pdl < 0 Then pdl = 0
-                            scene.slot(slotID) = CByte(pdl)
+                            level = CInt(sDT)
+                            If level > 255 Then level = 255
+                            If level < 0 Then level = 0
+                            scene.slot(slotID) = CByte(level)
                         Else
                             scene.slot(slotID) = Nothing
                         End If
@@ -542,7 +542,7 @@ Public Class IS1200_data
         Dim schedule As schedule
         Dim s As scene
         Dim scene As XmlElement
-        Dim pdl As Integer
+        Dim slotIndex As Integer
         Try
             config = New XmlDocument
             sb = New System.Text.StringBuilder
@@ -638,9 +638,9 @@ Public Class IS1200_data
                 ' values is followed by a comma and unset slots stay empty, so the values 255,
                 ' unset, 0 write "255,,0,".
                 sb.Remove(0, sb.Length)
-                For pdl = 0 To 511
-                    If s.slot(pdl).HasValue Then
-                        sb.Append(CType(s.slot(pdl), Byte))
+                For slotIndex = 0 To 511
+                    If s.slot(slotIndex).HasValue Then
+                        sb.Append(CType(s.slot(slotIndex), Byte))
                     End If
                     sb.Append(",")
                 Next
@@ -1121,8 +1121,8 @@ Public Class IS1200_data
         ''' event is raised in every case.
         ''' </summary>
         Public Sub SetSlot(ByVal SlotID As Integer, ByVal value As String)
-            Dim pdlb As Byte?
-            pdlb = Nothing
+            Dim level As Byte?
+            level = Nothing
             Dim iv As Integer
             Dim pcV As Integer
             Try
@@ -1132,20 +1132,20 @@ Public Class IS1200_data
                     If IsNumeric(value) Then
                         iv = CInt(value)
                         If iv > 255 Then iv = 255
-                        pdlb = CByte(iv)
+                        level = CByte(iv)
                     Else
                         If value.StartsWith("Z") Then
-                            pdlb = CByte(0)
+                            level = CByte(0)
                         Else
                             If value.StartsWith("F") Then
-                                pdlb = CByte(255)
+                                level = CByte(255)
                             Else
                                 If value.EndsWith("%") Then
                                     pcV = CInt(value.Substring(0, value.Length - 1))
                                     pcV *= 255
                                     pcV \= 100
                                     If pcV > 255 Then pcV = 255
-                                    pdlb = CByte(pcV)
+                                    level = CByte(pcV)
                                 End If
                             End If
                         End If
@@ -1153,7 +1153,7 @@ Public Class IS1200_data
                 End If
             Catch ex As Exception
             End Try
-            Me.slot(SlotID) = pdlb
+            Me.slot(SlotID) = level
             RaiseEvent Scene_Slot_Changed(Me, SlotID)
         End Sub
         Public Sub SetSlot(ByVal SlotID As Integer, ByVal value As Byte)
