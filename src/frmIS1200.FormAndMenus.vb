@@ -515,14 +515,14 @@ Partial Public Class frmIS1200
                 m_IS1200.SetMode(IS1200_hardware.modeType.MODE_PROGRAMMING)
                 m_IS1200.WriteDevice(memMap.memory)
                 status("Set Clock ...")
-                Dim neg As Boolean = False
-                Dim off As Integer
+                Dim stopped As Boolean = False
+                Dim cal As Integer
                 Dim dt As New Date
-                ' The clock is read only to get its offset; the date read back is discarded. The
-                ' clock is then set to the PC's current time, keeping that offset, with the sign
-                ' flag forced to False.
-                m_IS1200.getClock_M41T81S(dt, off, neg)
-                m_IS1200.setclock_M41T81S(Now(), off, False)
+                ' The clock is read only to get its calibration; the date read back is discarded.
+                ' The clock is then set to the PC's current time, keeping that calibration, with
+                ' the stop flag forced to False.
+                m_IS1200.getClock_M41T81S(dt, cal, stopped)
+                m_IS1200.setclock_M41T81S(Now(), cal, False)
 
                 status("Verify Device ...")
                 Dim v As Integer = m_IS1200.VerifyDevice(memMap.memory)
