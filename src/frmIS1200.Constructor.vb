@@ -58,17 +58,11 @@ Partial Public Class frmIS1200
 
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' Owned components are released only on an explicit Dispose. When disposing is False,
-        ' other managed objects may already have been finalized and must not be touched.
         If disposing Then
-            ' components stays Nothing when the designer added no component that needs it. The
-            ' check keeps Dispose from failing in that case.
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
         End If
-        ' The base class is called on both paths, so the form's window handle and its controls are
-        ' still released when disposing is False.
         MyBase.Dispose(disposing)
     End Sub
 

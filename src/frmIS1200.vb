@@ -4,11 +4,6 @@ Partial Public Class frmIS1200
     Inherits System.Windows.Forms.Form
 
     Private components As System.ComponentModel.IContainer
-    ''' <summary>
-    ''' Controls are declared WithEvents so Handles clauses can attach to them. Assigning a new
-    ''' instance to one of these fields detaches those handlers from the old instance and attaches
-    ''' them to the new one.
-    ''' </summary>
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents cboScheduleScene As System.Windows.Forms.ComboBox
     Friend WithEvents Label4 As System.Windows.Forms.Label
@@ -108,18 +103,8 @@ Partial Public Class frmIS1200
     ''' column is its index minus 6; for example, column 9 is offset 3.
     ''' </summary>
     Const SlotStartCol As Integer = 6
-    ''' <summary>
-    ''' This holds Nothing until assigned, so any member access on it before then raises a
-    ''' NullReferenceException.
-    ''' </summary>
     Dim m_IS1200 As IS1200_hardware
-    ''' <summary>
-    ''' Like the field above, this is Nothing until assigned.
-    ''' </summary>
     Dim m_data As IS1200_data
-    ''' <summary>
-    ''' This is also Nothing until assigned.
-    ''' </summary>
     Dim SG3_MenuController As SG3_Controller_Menu
 
     'SG3 grid objects
@@ -142,30 +127,11 @@ Partial Public Class frmIS1200
     Dim VC_CH_Type3 As SourceGrid3.Cells.Views.Cell
     Dim VC_err As SourceGrid3.Cells.Views.Cell
 
-    ''' <summary>
-    ''' StreamWriter buffers its output. Lines reach the file only after Flush, Close or Dispose,
-    ''' and the file stays open until the writer is closed.
-    ''' </summary>
     Dim oLogStreamWriter As StreamWriter
-    ''' <summary>
-    ''' As a String field, this is Nothing until first assigned.
-    ''' </summary>
     Dim m_Status As String
-    ''' <summary>
-    ''' This starts as False, the default for a Boolean field.
-    ''' </summary>
     Dim m_ctrl As Boolean
-    ''' <summary>
-    ''' This starts as 0, the default for an Integer field, which is also the value of slotNumRow.
-    ''' </summary>
     Dim m_row As Integer
-    ''' <summary>
-    ''' This starts as False, the default for a Boolean field.
-    ''' </summary>
     Dim bCaptureInsert As Boolean
-    ''' <summary>
-    ''' This starts as False, the default for a Boolean field.
-    ''' </summary>
     Dim bLock As Boolean
 
 End Class
