@@ -874,7 +874,6 @@ Public Class IS1200_data
                 RaiseEvent Scene_Info_Changed(s)
                 newindex = newindex + 1
             Next
-            newindex = 1
             For Each ctrg In c_InputTriggers
                 If ctrg.sceneID > index Then
                     ctrg.sceneID -= 1
@@ -884,9 +883,7 @@ Public Class IS1200_data
                     ctrg.action = 0
                     ctrg.sceneID = 0
                 End If
-                newindex += 1
             Next
-            newindex = 1
             For Each sch In c_schedules
                 If sch.sceneID > index Then
                     sch.sceneID -= 1
@@ -894,7 +891,6 @@ Public Class IS1200_data
                     sch.action = 0
                     sch.sceneID = 0
                 End If
-                newindex += 1
             Next
         End If
 
